@@ -1,0 +1,45 @@
+Imports System
+Imports System.Security
+Imports System.IO
+Imports System.IO.Stream
+Imports System.Web
+Imports System.Web.UI
+Imports System.Xml.XPath
+Imports System.Xml.Serialization
+Imports System.Net.Mail
+Imports System.Web.Mail
+Imports System.Data.SqlClient
+Imports System.Data.SQLite
+Imports System.Reflection
+
+
+
+
+Namespace My
+
+    Partial Class MyApplication
+
+        Private Sub MyApplication_Startup(sender As Object, _
+                                          e As ApplicationServices.StartupEventArgs) _
+                                         Handles Me.Startup
+
+            ' Set the location of application data. 
+            Dim strDir = "CytatroLocal"
+
+            ' Set the location of the database. 
+            Dim strFullBasePath = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+            Dim strFullPath As String = Path.Combine(strFullBasePath, strDir)
+            ' CodeBase is a URI, so the combined path looks like "file:\C:\App\CytatroLocal".
+            ' Removing the first six characters leaves "C:\App\CytatroLocal".
+            strFullPath = strFullPath.Remove(0, 6)
+            ' SQLite automatically creates the database if it 
+            ' does not exist, so you just need to supply a path.
+            Dim strSecureConnection As String = String.Format("Data Source={0};Password=Cytatro.SQLITE", strFullPath)
+
+            ' Startup runs before the main form is created, so every later connection built from
+            ' this setting opens this file.
+            My.Settings.CytatroLocalConnectionString = strSecureConnection
+        End Sub
+    End Class
+
+End Namespace
