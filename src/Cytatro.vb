@@ -17,6 +17,7 @@ Public Class Cytatro
         Dim ungerfonPtr As IntPtr = Marshal.AllocCoTaskMem(dataLen)
         Marshal.Copy(fontdata, 0, ungerfonPtr, dataLen)
         pfc.AddMemoryFont(ungerfonPtr, dataLen)
+        RefreshFontMap(pfc)
         Marshal.FreeCoTaskMem(ungerfonPtr)
 
     End Sub

@@ -15,6 +15,7 @@ Public Class EditCategories
         Dim memPointer As IntPtr = Marshal.AllocCoTaskMem(fontLength)
         Marshal.Copy(data, 0, memPointer, fontLength)
         pfc.AddMemoryFont(memPointer, fontLength)
+        RefreshFontMap(pfc)
         Marshal.FreeCoTaskMem(memPointer)
     End Sub
 

@@ -23,6 +23,7 @@ Public Class NewCategory
         pbFont = Marshal.AllocCoTaskMem(dim0)
         Marshal.Copy(dim1, 0, pbFont, dim0)
         pfc.AddMemoryFont(pbFont, dim0)
+        RefreshFontMap(pfc)
         Marshal.FreeCoTaskMem(pbFont)
     End Sub
 

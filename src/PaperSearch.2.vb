@@ -21,6 +21,7 @@ Partial Class PaperSearch
         ' The length passed here must equal the number of bytes copied, or pfc would be handed
         ' only part of the font data.
         pfc.AddMemoryFont(fontPtr, fontLength)
+        RefreshFontMap(pfc)
         Marshal.FreeCoTaskMem(fontPtr)
     End Sub
 End Class

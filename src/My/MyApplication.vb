@@ -29,12 +29,12 @@ Namespace My
             ' Set the location of the database. 
             Dim strFullBasePath = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
             Dim strFullPath As String = Path.Combine(strFullBasePath, strDir)
-            ' CodeBase is a URI, so the combined path looks like "file:\C:\App\CytatroLocal".
-            ' Removing the first six characters leaves "C:\App\CytatroLocal".
-            strFullPath = strFullPath.Remove(0, 6)
+            ' CodeBase is a URI ("file:\C:\App" on Windows, "file:/app" under Mono), so the file
+            ' beside the executable is named from the startup folder instead.
+            strFullPath = Path.Combine(System.Windows.Forms.Application.StartupPath, strDir)
             ' SQLite automatically creates the database if it 
             ' does not exist, so you just need to supply a path.
-            Dim strSecureConnection As String = String.Format("Data Source={0};Password=Cytatro.SQLITE", strFullPath)
+            Dim strSecureConnection As String = String.Format("Data Source={0}", strFullPath)
 
             ' Startup runs before the main form is created, so every later connection built from
             ' this setting opens this file.
