@@ -1,7 +1,14 @@
 #!/usr/bin/env bash
-# Builds the program and starts it under Mono (on a virtual display when none is set).
+# Builds the program and the stand-in servers, starts the stand-in (an HTTP proxy on 127.0.0.1),
+# then the program under Mono with http_proxy pointing at it (on a virtual display when none is set).
 set -euo pipefail
 cd "$(dirname "$0")"
+port=${STANDIN_PORT:-8642}
 dotnet build src/Cytatro.vbproj -nologo -v q
+dotnet build stubs/StandIn.vbproj -nologo -v q
+mono stubs/bin/Debug/StandIn.exe "$port" > stubs/standin.log 2>&1 &
+standin=$!
+trap 'kill $standin' EXIT
+export http_proxy=http://127.0.0.1:$port
 cd src/bin/Debug
-if [ -n "${DISPLAY:-}" ]; then exec mono Cytatro.exe; else exec xvfb-run -a -s "-screen 0 1280x900x24" mono Cytatro.exe; fi
+if [ -n "${DISPLAY:-}" ]; then mono Cytatro.exe; else xvfb-run -a -s "-screen 0 1280x900x24" mono Cytatro.exe; fi

@@ -39,6 +39,12 @@ Namespace My
             ' Startup runs before the main form is created, so every later connection built from
             ' this setting opens this file.
             My.Settings.CytatroLocalConnectionString = strSecureConnection
+
+            ' Mono saves a user setting that was never assigned as an empty value at exit, so each
+            ' setting is assigned its own value once here.
+            For Each setting As Configuration.SettingsProperty In My.Settings.Properties
+                My.Settings(setting.Name) = My.Settings(setting.Name)
+            Next
         End Sub
     End Class
 

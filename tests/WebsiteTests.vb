@@ -1,0 +1,37 @@
+Imports Xunit
+
+Public Class WebsiteTests
+    <Fact>
+    Public Sub UpdateTablesFillsTheFourTablesFromTheWebsite()
+        FreshDatabase()
+        EnsureStarted()
+        Assert.True(New MainClass().subUpdateTables())
+        Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblSupportedSites WHERE CodeName = 'journals-publisher'"))
+        Assert.Equal(27L, Scalar("SELECT COUNT(*) FROM tblMatchStrings"))
+        Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblServers WHERE IsActive = 1"))
+        Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM tblMirrors"))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateTablesFailsWhenATableCannotBeFetched()
+        FreshDatabase()
+        EnsureStarted()
+        Dim website As String = Global.Cytatro.My.MySettings.Default.WebsiteURL
+        Global.Cytatro.My.MySettings.Default.WebsiteURL = "http://www.gone.example"
+        Try
+            Assert.False(New MainClass().subUpdateTables())
+        Finally
+            Global.Cytatro.My.MySettings.Default.WebsiteURL = website
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WebServiceSaysWhichUpdateTheStandInHas()
+        SetStandIn("ProgramVersion", "1.90")
+        Dim service As New Global.Cytatro.com.cytatro.www.WebService
+        Assert.Equal("UpdateFiles", service.getUpdateStatus("1.86"))
+        SetStandIn("ProgramVersion", "1.86")
+        Assert.Equal("UpdateTables", service.getUpdateStatus("1.86"))
+        Assert.Equal("1.87", service.getLastVersion())
+    End Sub
+End Class
