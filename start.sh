@@ -6,9 +6,11 @@ cd "$(dirname "$0")"
 port=${STANDIN_PORT:-8642}
 dotnet build src/Cytatro.vbproj -nologo -v q
 dotnet build stubs/StandIn.vbproj -nologo -v q
+dotnet build stubs/explorer/Explorer.vbproj -nologo -v q
 mono stubs/bin/Debug/StandIn.exe "$port" > stubs/standin.log 2>&1 &
 standin=$!
 trap 'kill $standin' EXIT
 export http_proxy=http://127.0.0.1:$port
+export PATH="$PWD/stubs/bin/desktop:$PATH" BROWSER="$PWD/stubs/bin/desktop/explorer.exe"
 cd src/bin/Debug
 if [ -n "${DISPLAY:-}" ]; then mono Cytatro.exe; else xvfb-run -a -s "-screen 0 1280x900x24" mono Cytatro.exe; fi

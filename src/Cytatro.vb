@@ -244,7 +244,7 @@ Public Class Cytatro
         ' does nothing.
         If Uri.TryCreate(My.Settings.AdsDestinationURL, UriKind.Absolute, adsDestination) AndAlso
            (adsDestination.Scheme = Uri.UriSchemeHttp OrElse adsDestination.Scheme = Uri.UriSchemeHttps) Then
-            Process.Start(adsDestination.AbsoluteUri)
+            OpenWithDesktop(adsDestination.AbsoluteUri)
         End If
     End Sub
     Private Sub subSetCurrentMenuButton(btnCurrentButton As Button)
@@ -391,7 +391,7 @@ Public Class Cytatro
     End Sub
 
     Private Sub btnLunchUpdateLink_Click(sender As Object, e As EventArgs) Handles btnLunchUpdateLink.Click
-        Process.Start(My.Settings.WebsiteURL + "/CytatroPlus/Update.aspx?v=" + My.Settings.Version)
+        OpenWithDesktop(My.Settings.WebsiteURL + "/CytatroPlus/Update.aspx?v=" + My.Settings.Version)
     End Sub
 
     Private Sub btnDonation_Click(sender As Object, e As EventArgs) Handles btnDonation.Click
@@ -426,7 +426,7 @@ Public Class Cytatro
         If Not (Integer.TryParse(amount, result)) Then
             MessageBox.Show("لطفاً یک عدد صحیح وارد نمایید", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
-            Process.Start(My.Settings.WebsiteURL + "/CytatroPlus/Donation.aspx?amount=" + result)
+            OpenWithDesktop(My.Settings.WebsiteURL + "/CytatroPlus/Donation.aspx?amount=" + result)
 
         End If
     End Sub
@@ -773,11 +773,11 @@ Public Class Cytatro
     End Sub
 
     Private Sub lblAboutWebsiteLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblAboutWebsiteLink.LinkClicked
-        Process.Start(My.Settings.WebsiteURL)
+        OpenWithDesktop(My.Settings.WebsiteURL)
     End Sub
 
     Private Sub lblHelpSearch_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblHelpSearch.LinkClicked
-        Process.Start(My.Settings.WebsiteURL + "/cytatroplus/help?q=search")
+        OpenWithDesktop(My.Settings.WebsiteURL + "/cytatroplus/help?q=search")
     End Sub
 
     Private Sub btnInitDatabase_Click(sender As Object, e As EventArgs) Handles btnInitDatabase.Click
@@ -841,19 +841,19 @@ Public Class Cytatro
     End Property
 
     Private Sub imgAboutTelegram_Click(sender As Object, e As EventArgs) Handles imgAboutTelegram.Click
-        Process.Start("http://telegram.me/Cytatro")
+        OpenWithDesktop("http://telegram.me/Cytatro")
     End Sub
 
     Private Sub imAboutTwitter_Click(sender As Object, e As EventArgs) Handles imAboutTwitter.Click
-        Process.Start("https://twitter.com/Cytatro")
+        OpenWithDesktop("https://twitter.com/Cytatro")
     End Sub
 
     Private Sub imgAboutGooglePlus_Click(sender As Object, e As EventArgs) Handles imgAboutGooglePlus.Click
-        Process.Start("https://plus.google.com/b/100000000000000000000/100000000000000000000")
+        OpenWithDesktop("https://plus.google.com/b/100000000000000000000/100000000000000000000")
     End Sub
 
     Private Sub imgAboutFacebook_Click(sender As Object, e As EventArgs) Handles imgAboutFacebook.Click
-        Process.Start("https://www.facebook.com/Cytatro")
+        OpenWithDesktop("https://www.facebook.com/Cytatro")
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick

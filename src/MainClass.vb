@@ -111,7 +111,7 @@ Public Class MainClass
             ' Under the debugger the tables are read from two folders above the executable's
             ' folder. For example, bin\Debug\Cytatro.exe resolves to the folder that holds bin.
             If System.Diagnostics.Debugger.IsAttached Then
-                strUrl = Directory.GetParent(Directory.GetParent(System.IO.Path.GetDirectoryName(Application.ExecutablePath)).ToString()).ToString & "\"
+                strUrl = Directory.GetParent(Directory.GetParent(System.IO.Path.GetDirectoryName(Application.ExecutablePath)).ToString()).ToString & Path.DirectorySeparatorChar
             Else
                 ' WebsiteURL is joined with a leading slash, so it should be stored without a
                 ' trailing one.

@@ -242,7 +242,7 @@ Partial Public Class PaperSearch
             CategoriesPathCmd.CommandText = "Select * From tblCategories WHERE Id=" & numOfCategory & ";"
             Using drCategoryPath As SQLiteDataReader = CategoriesPathCmd.ExecuteReader()
                 While drCategoryPath.Read()
-                    strFilePathExist = drCategoryPath("Path") & "\"
+                    strFilePathExist = drCategoryPath("Path") & Path.DirectorySeparatorChar
                 End While
             End Using
         End Using
@@ -296,7 +296,7 @@ Partial Public Class PaperSearch
                     If prtResumeDownloadPointer = 0 Then
                         ' The temp file sits under the working directory, not the category folder,
                         ' and the move at the end places it in the category folder.
-                        strFilePathToWriteFileToTemp = Directory.GetCurrentDirectory & "\temp\"
+                        strFilePathToWriteFileToTemp = Path.Combine(Directory.GetCurrentDirectory, "temp") & Path.DirectorySeparatorChar
                         Directory.CreateDirectory(strFilePathToWriteFileToTemp)
                         strFilePathToWriteFileToTemp = strFilePathToWriteFileToTemp & prtFileName & "_temp"
                         File.Delete(strFilePathToWriteFileToTemp)
@@ -474,9 +474,9 @@ Partial Public Class PaperSearch
             ' Making the open button the accept button lets Enter open the file just saved.
             Me.AcceptButton = btnOpenPaperFile
             btnOpenPaperFile.Focus()
-            txtShowSaveToPath3.Text = txtShowSaveToPath2.Text + "\" + prtFileName
+            txtShowSaveToPath3.Text = Path.Combine(txtShowSaveToPath2.Text, prtFileName)
             If ckbOpenPaperFile.Checked Then
-                System.Diagnostics.Process.Start(txtShowSaveToPath3.Text)
+                OpenWithDesktop(txtShowSaveToPath3.Text)
             End If
             If ckbCloseDownloadWindow.Checked Then
                 Me.Close()
@@ -643,7 +643,7 @@ Partial Public Class PaperSearch
     End Sub
 
     Private Sub btnOpenPaperFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpenPaperFile.Click
-        System.Diagnostics.Process.Start(txtShowSaveToPath3.Text)
+        OpenWithDesktop(txtShowSaveToPath3.Text)
     End Sub
 
     Private Sub btnOpenPaperFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpenPaperFolder.Click

@@ -283,7 +283,7 @@ Partial Class PaperSearch
 
     Private Sub lblHelpDOISearch_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblHelpSearchLink.LinkClicked
         ' Opens the help page in the default browser, built from the WebsiteURL setting.
-        Process.Start(My.Settings.WebsiteURL & "/cytatroplus/help?q=searchdoi")
+        OpenWithDesktop(My.Settings.WebsiteURL & "/cytatroplus/help?q=searchdoi")
     End Sub
 
     ''' <summary>
