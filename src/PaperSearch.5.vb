@@ -254,6 +254,7 @@ Partial Public Class PaperSearch
 
                         Dim strReadFile As String
                         strReadFile = readFile.ReadToEnd()
+                        respFile.Close()
                         ' Double quotes become single quotes, so the marker strings and the mirror
                         ' RegEx patterns must be written with single quotes. The text is kept in
                         ' this form in prtServerStream.
@@ -427,6 +428,7 @@ Partial Public Class PaperSearch
                             Else
                                 decFileSizeFound = CType(objWebResponse.Headers("Content-Length"), Decimal)
                             End If
+                            objWebResponse.Close()
 
                         Catch exp As Exception
                             ' Any failure of the size check is treated like the captcha case, so

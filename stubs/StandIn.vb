@@ -146,7 +146,7 @@ Module StandIn
         Dim chunk As Integer = If(reply.Throttle, 4096, Math.Max(reply.Body.Length, 1))
         For offset As Integer = 0 To reply.Body.Length - 1 Step chunk
             stream.Write(reply.Body, offset, Math.Min(chunk, reply.Body.Length - offset))
-            If reply.Throttle Then Thread.Sleep(10)
+            If reply.Throttle Then Thread.Sleep(20)
         Next
     End Sub
 

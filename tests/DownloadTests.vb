@@ -1,0 +1,118 @@
+Imports System.IO
+Imports System.Net
+Imports Xunit
+
+Public Class DownloadTests
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "cytatro-downloads-" & Guid.NewGuid.ToString("N"))
+
+    ''' <summary>Fresh tables and one default category whose folder is a Unix path.</summary>
+    Private Sub FreshTablesAndCategory()
+        FreshDatabase()
+        EnsureStarted()
+        Assert.True(New MainClass().subUpdateTables())
+        Scalar("INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (1, 'Unreads', 'Unreads', '" & folder & "', '" & folder & "', 1, 1, 1, 1, 1, 0);")
+    End Sub
+
+    ''' <summary>Searches as the main form does and waits for the file search to end.</summary>
+    Private Function FindFile(ByVal doi As String) As PaperSearch
+        Dim window As New PaperSearch(doi)
+        window.Show()
+        Assert.True(PumpUntil(Function() (window.pnlSearchFileSuccess.Visible OrElse window.pnlSearchFileError.Visible) AndAlso Not window.bgwFetchAbstract.IsBusy AndAlso Not window.bgwConnectToMirrors.IsBusy))
+        Return window
+    End Function
+
+    Private Function Download(ByVal window As PaperSearch) As String
+        window.btnDownloadFile.PerformClick()
+        Assert.True(PumpUntil(Function() window.pnlDownloadFileCompleted.Visible))
+        Return window.txtShowSaveToPath3.Text
+    End Function
+
+    Private Function StandInFile(ByVal url As String) As Byte()
+        Using client As New WebClient()
+            Return client.DownloadData(url)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DirectDownloadSavesTheFileIntoTheCategoryFolder()
+        FreshTablesAndCategory()
+        Dim saved As New List(Of String)
+        OnUiThread(Sub()
+                       For i As Integer = 1 To 2
+                           Dim window As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                           Assert.Contains("118", window.btnDownloadFile.Text)
+                           saved.Add(Download(window))
+                           window.Close()
+                       Next
+                   End Sub)
+        Assert.Equal(Path.Combine(folder, "Fast Retrieval of Scientific Papers by Identifier.pdf"), saved(0))
+        Assert.Equal(Path.Combine(folder, "Fast Retrieval of Scientific Papers by Identifier (2).pdf"), saved(1))
+        Assert.Equal(StandInFile("http://files.articles-server.example/pdf/10.5555-cyt.2015.001.pdf"), File.ReadAllBytes(saved(0)))
+        Assert.Equal("Fast Retrieval of Scientific Papers by Identifier (2).pdf", Scalar("SELECT FileName FROM tblPapers"))
+        Assert.Equal("1", Scalar("SELECT Category FROM tblPapers"))
+        Assert.Equal(2L, Scalar("SELECT NumOfSuccessfulDownloads FROM tblStatistics"))
+        Assert.Equal(2L, Scalar("SELECT NumOfSuccessfulFileSearches FROM tblStatistics"))
+        Assert.Equal(2L, Scalar("SELECT NumOfUses FROM tblServers WHERE Id = 1"))
+        Assert.Equal(2L, Scalar("SELECT NumOfUses FROM tblMirrors WHERE Id = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub CaptchaDownloadRefusesAWrongCodeAndTakesTheRightOne()
+        FreshTablesAndCategory()
+        OnUiThread(Sub()
+                       Dim window As PaperSearch = FindFile("10.5555/cyt.2015.002")
+                       Assert.True(PumpUntil(Function() window.imgCaptchaCode.Visible AndAlso Not window.bgwLoadCaptcha.IsBusy))
+                       Dim firstSession As String = window.prtSciHubPHPSESSID
+                       window.txtCaptchaCode.Text = "WRONG"
+                       window.btnDownloadFile.PerformClick()
+                       Assert.True(PumpUntil(Function() window.lblCaptchaMsg.Text <> "" AndAlso window.imgCaptchaCode.Visible AndAlso Not window.bgwLoadCaptcha.IsBusy))
+                       Assert.Equal("کد وارد شده اشتباه است، لطفاً دوباره تلاش کنید", window.lblCaptchaMsg.Text)
+                       Assert.NotEqual(firstSession, window.prtSciHubPHPSESSID)
+                       Dim line As String = File.ReadAllLines(ReceivedFile).Last(Function(l) l.StartsWith("captcha PHPSESSID=" & window.prtSciHubPHPSESSID & " "))
+                       window.txtCaptchaCode.Text = line.Substring(line.IndexOf("code=") + 5)
+                       Dim saved As String = Download(window)
+                       Dim pdf As String = File.ReadAllText(saved)
+                       Assert.StartsWith("%PDF-1.4", pdf)
+                       Assert.Contains("(DOI 10.5555/cyt.2015.002) Tj", pdf)
+                       window.Close()
+                   End Sub)
+        Assert.Equal(1L, Scalar("SELECT NumOfUses FROM tblMirrors WHERE Id = 2"))
+    End Sub
+
+    <Fact>
+    Public Sub PausedDownloadResumesFromWhereItStopped()
+        FreshTablesAndCategory()
+        OnUiThread(Sub()
+                       Dim window As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       window.btnDownloadFile.PerformClick()
+                       Assert.True(PumpUntil(Function() window.prbDownloadFile.Value > 0))
+                       window.btnPauseDownload.PerformClick()
+                       Assert.True(PumpUntil(Function() Not window.bgwDownloadFile.IsBusy))
+                       Assert.False(window.pnlDownloadFileCompleted.Visible)
+                       Dim kept As Integer = window.prtResumeDownloadPointer
+                       Assert.InRange(kept, 1, 120000)
+                       window.btnPauseDownload.PerformClick()
+                       Assert.True(PumpUntil(Function() window.pnlDownloadFileCompleted.Visible))
+                       Assert.Equal(StandInFile("http://files.articles-server.example/pdf/10.5555-cyt.2015.001.pdf"), File.ReadAllBytes(window.txtShowSaveToPath3.Text))
+                       window.Close()
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MissingFileAndTimedOutServerShowTheirPanels()
+        FreshTablesAndCategory()
+        OnUiThread(Sub()
+                       Dim missing As PaperSearch = FindFile("10.5555/cyt.2016.004")
+                       Assert.True(missing.pnlSearchFileError.Visible)
+                       Assert.True(missing.btnCloseWindow.Visible)
+                       Assert.False(missing.btnRetry1.Visible)
+                       missing.Close()
+                       Dim slow As PaperSearch = FindFile("10.5555/cyt.2016.003")
+                       Assert.True(slow.pnlSearchFileError.Visible)
+                       Assert.True(slow.btnRetry1.Visible)
+                       Assert.False(slow.btnCloseWindow.Visible)
+                       slow.Close()
+                   End Sub)
+        Assert.Equal(0L, Scalar("SELECT NumOfSuccessfulFileSearches FROM tblStatistics"))
+    End Sub
+End Class
