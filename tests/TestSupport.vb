@@ -70,3 +70,17 @@ Public Module TestSupport
         Return False
     End Function
 End Module
+
+''' <summary>Answers the next modal dialog the program opens, as the user would, from inside its loop.</summary>
+Public Module DialogAnswers
+    Public Sub AnswerNextDialog(ByVal answer As Action(Of Form))
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
+                                   If dialog Is Nothing Then Return
+                                   timer.Stop()
+                                   answer(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+End Module
