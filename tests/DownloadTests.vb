@@ -23,7 +23,7 @@ Public Class DownloadTests
 
     Private Function Download(ByVal window As PaperSearch) As String
         window.btnDownloadFile.PerformClick()
-        Assert.True(PumpUntil(Function() window.pnlDownloadFileCompleted.Visible))
+        Assert.True(PumpUntil(Function() window.pnlDownloadFileCompleted.Visible OrElse window.IsDisposed))
         Return window.txtShowSaveToPath3.Text
     End Function
 
@@ -38,12 +38,19 @@ Public Class DownloadTests
         FreshTablesAndCategory()
         Dim saved As New List(Of String)
         OnUiThread(Sub()
-                       For i As Integer = 1 To 2
-                           Dim window As PaperSearch = FindFile("10.5555/cyt.2015.001")
-                           Assert.Contains("118", window.btnDownloadFile.Text)
-                           saved.Add(Download(window))
-                           window.Close()
-                       Next
+                       Dim first As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       Assert.Contains("118", first.btnDownloadFile.Text)
+                       saved.Add(Download(first))
+                       first.Close()
+                       ' The second download opens the file and closes the window by itself.
+                       Dim second As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       second.ckbOpenPaperFile.Checked = True
+                       second.ckbCloseDownloadWindow.Checked = True
+                       saved.Add(Download(second))
+                       Assert.True(PumpUntil(Function() second.IsDisposed))
+                       Assert.True(Global.Cytatro.My.MySettings.Default.AutoCloseDownloadWindow)
+                       second.ckbOpenPaperFile.Checked = False
+                       second.ckbCloseDownloadWindow.Checked = False
                    End Sub)
         Assert.Equal(Path.Combine(folder, "Fast Retrieval of Scientific Papers by Identifier.pdf"), saved(0))
         Assert.Equal(Path.Combine(folder, "Fast Retrieval of Scientific Papers by Identifier (2).pdf"), saved(1))
@@ -54,6 +61,7 @@ Public Class DownloadTests
         Assert.Equal(2L, Scalar("SELECT NumOfSuccessfulFileSearches FROM tblStatistics"))
         Assert.Equal(2L, Scalar("SELECT NumOfUses FROM tblServers WHERE Id = 1"))
         Assert.Equal(2L, Scalar("SELECT NumOfUses FROM tblMirrors WHERE Id = 1"))
+        Assert.True(PumpUntil(Function() OpenedAddresses().Contains(saved(1)), 10))
     End Sub
 
     <Fact>

@@ -2,8 +2,6 @@ Imports System.IO
 Imports Xunit
 
 Public Class MainFormTests
-    Private ReadOnly opened As String = Path.GetFullPath(Path.Combine(SourceFolder, "..", "stubs", "bin", "desktop", "opened.txt"))
-
     Private Function OpenMainForm() As Global.Cytatro.Cytatro
         Dim form As New Global.Cytatro.Cytatro
         form.Show()
@@ -15,10 +13,6 @@ Public Class MainFormTests
         form.Close()
         Assert.True(PumpUntil(Function() form.IsDisposed))
     End Sub
-
-    Private Function OpenedAddresses() As String()
-        Return If(File.Exists(opened), File.ReadAllLines(opened), New String() {})
-    End Function
 
     Private Sub SeedForCloseSync(ByVal volume As String)
         Scalar("UPDATE tblStatistics SET NumOfSearchesTemp = 3, NumOfSuccessfulSearchesTemp = 2, NumOfSuccessfulFileSearchesTemp = 1, NumOfSuccessfulDownloadsTemp = 1 WHERE Id = 1;")

@@ -21,6 +21,12 @@ Public Module StandInServer
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
     End Sub
 
+    ''' <summary>What the Explorer stand-in was given to open, as xdg-open's browser.</summary>
+    Public Function OpenedAddresses() As String()
+        Dim opened As String = Path.Combine(SourceFolder, "..", "stubs", "bin", "desktop", "opened.txt")
+        Return If(File.Exists(opened), File.ReadAllLines(opened), New String() {})
+    End Function
+
     ''' <summary>Sets one line of the stand-in's settings file.</summary>
     Public Sub SetStandIn(ByVal name As String, ByVal value As String)
         EnsureStarted()
