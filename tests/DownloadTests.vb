@@ -7,9 +7,7 @@ Public Class DownloadTests
 
     ''' <summary>Fresh tables and one default category whose folder is a Unix path.</summary>
     Private Sub FreshTablesAndCategory()
-        FreshDatabase()
-        EnsureStarted()
-        Assert.True(New MainClass().subUpdateTables())
+        FreshTables()
         Scalar("INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (1, 'Unreads', 'Unreads', '" & folder & "', '" & folder & "', 1, 1, 1, 1, 1, 0);")
     End Sub
 

@@ -23,9 +23,7 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub CloseSyncSendsEverythingAndClearsWhatTheServerConfirmed()
-        FreshDatabase()
-        EnsureStarted()
-        Assert.True(New MainClass().subUpdateTables())
+        FreshTables()
         SeedForCloseSync("12")
         OnUiThread(Sub()
                        Dim form As Global.Cytatro.Cytatro = OpenMainForm()

@@ -1,12 +1,6 @@
 Imports Xunit
 
 Public Class SearchTests
-    Private Sub FreshTables()
-        FreshDatabase()
-        EnsureStarted()
-        Assert.True(New MainClass().subUpdateTables())
-    End Sub
-
     ''' <summary>Opens the search window as the main form does and waits until its workers are done.</summary>
     Private Function Search(ByVal input As String) As PaperSearch
         Dim window As New PaperSearch(input)

@@ -21,6 +21,13 @@ Public Module StandInServer
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
     End Sub
 
+    ''' <summary>A fresh database whose lookup tables come from the stand-in's website.</summary>
+    Public Sub FreshTables()
+        FreshDatabase()
+        EnsureStarted()
+        Xunit.Assert.True(New MainClass().subUpdateTables())
+    End Sub
+
     ''' <summary>What the Explorer stand-in was given to open, as xdg-open's browser.</summary>
     Public Function OpenedAddresses() As String()
         Dim opened As String = Path.Combine(SourceFolder, "..", "stubs", "bin", "desktop", "opened.txt")

@@ -3,9 +3,7 @@ Imports Xunit
 Public Class WebsiteTests
     <Fact>
     Public Sub UpdateTablesFillsTheFourTablesFromTheWebsite()
-        FreshDatabase()
-        EnsureStarted()
-        Assert.True(New MainClass().subUpdateTables())
+        FreshTables()
         Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblSupportedSites WHERE CodeName = 'journals-publisher'"))
         Assert.Equal(27L, Scalar("SELECT COUNT(*) FROM tblMatchStrings"))
         Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblServers WHERE IsActive = 1"))
