@@ -17,6 +17,8 @@ Public Module StandInServer
         Dim port As Integer = 18000 + New Random().Next(2000)
         server = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}"" ""{3}""", Path.Combine(stubs, "bin", "Debug", "StandIn.exe"), port, SettingsFile, ReceivedFile)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         server.StandardOutput.ReadLine()
+        ' The stand-in writes a line a request; reading them on keeps it from blocking on a full pipe.
+        server.StandardOutput.BaseStream.CopyToAsync(Stream.Null)
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If Not server.HasExited Then server.Kill()
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
     End Sub
