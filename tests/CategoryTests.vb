@@ -23,13 +23,7 @@ Public Class CategoryTests
                        Assert.True(PumpUntil(Function() closing.lsbCategories.Items.Count = 2))
                        Dim adding As New NewCategory()
                        adding.Show()
-                       Dim warning As String = Nothing
-                       AnswerNextDialog(Sub(dialog)
-                                            warning = dialog.Text
-                                            dialog.Close()
-                                        End Sub)
-                       adding.btnOk.PerformClick()
-                       Assert.Equal("Warning", warning)
+                       Assert.Equal("Warning", MessageShownBy(adding.btnOk))
                        adding.txtTitle.Text = "Theses"
                        adding.txtPath.Text = "/tmp/theses"
                        adding.btnOk.PerformClick()

@@ -93,13 +93,7 @@ Public Class MainFormTests
                            Assert.True(form.rbtDonation9.Enabled)
                            form.rbtDonation9.Checked = True
                            form.txtCustomDonation.Text = "12.5"
-                           Dim warning As String = Nothing
-                           AnswerNextDialog(Sub(dialog)
-                                                warning = dialog.Text
-                                                dialog.Close()
-                                            End Sub)
-                           form.btnDonation.PerformClick()
-                           Assert.Equal("Warning", warning)
+                           Assert.Equal("Warning", MessageShownBy(form.btnDonation))
                            form.txtCustomDonation.Text = "1500"
                            form.btnDonation.PerformClick()
                            CloseAndWait(form)

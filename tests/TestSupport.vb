@@ -83,4 +83,15 @@ Public Module DialogAnswers
                                End Sub
         timer.Start()
     End Sub
+
+    ''' <summary>Clicks the button and returns the caption of the message box it opens, closing it.</summary>
+    Public Function MessageShownBy(ByVal button As Button) As String
+        Dim caption As String = Nothing
+        AnswerNextDialog(Sub(dialog)
+                             caption = dialog.Text
+                             dialog.Close()
+                         End Sub)
+        button.PerformClick()
+        Return caption
+    End Function
 End Module
