@@ -94,7 +94,7 @@ Partial Public Class PaperSearch
     Private Sub PaperSearch_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Loading the new captcha when the user once existed from this window (either for clicking on the other button|link)
         ' And get back the FOCUS on this window (without clicking on captcha, i.e without back to this window from the window which has opend in top of it
-        If Not (LastCaptchaLoad = prtCurrentCaptchaLoad) And Not (prtCurrentCaptchaLoad.ToString = "1/1/0001 12:00:00 AM") And btnDownloadFile.Enabled = True Then
+        If Not (LastCaptchaLoad = prtCurrentCaptchaLoad) And Not (prtCurrentCaptchaLoad = DateTime.MinValue) And btnDownloadFile.Enabled = True Then
             imgCaptchaLoading.Visible = True
             imgCaptchaCode.Visible = False
             txtCaptchaCode.Focus()

@@ -80,6 +80,16 @@ Public Class DownloadTests
                        Dim pdf As String = File.ReadAllText(saved)
                        Assert.StartsWith("%PDF-1.4", pdf)
                        Assert.Contains("(DOI 10.5555/cyt.2015.002) Tj", pdf)
+                       ' A window with a direct file loads no captcha when it is activated again.
+                       Dim direct As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       Dim reloading As Boolean? = Nothing
+                       AddHandler direct.Activated, Sub() reloading = direct.bgwLoadCaptcha.IsBusy
+                       window.Activate()
+                       Assert.True(PumpUntil(Function() Form.ActiveForm Is window))
+                       direct.Activate()
+                       Assert.True(PumpUntil(Function() reloading.HasValue))
+                       Assert.False(reloading.Value)
+                       direct.Close()
                        window.Close()
                    End Sub)
         Assert.Equal(1L, Scalar("SELECT NumOfUses FROM tblMirrors WHERE Id = 2"))
