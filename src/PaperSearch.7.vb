@@ -640,6 +640,7 @@ Partial Public Class PaperSearch
     Private Sub btnEditCategory_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditCategory.Click
         Dim editCategoriesForm As New EditCategories
         editCategoriesForm.ShowDialog()
+        PaperSearch_Activated(Me, EventArgs.Empty) ' Refreshes the categories list, since under Mono closing the dialog does not activate this window
     End Sub
 
     Private Sub btnOpenPaperFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpenPaperFile.Click

@@ -38,6 +38,15 @@ Public Class DownloadTests
         OnUiThread(Sub()
                        Dim first As PaperSearch = FindFile("10.5555/cyt.2015.001")
                        Assert.Contains("118", first.btnDownloadFile.Text)
+                       ' A category renamed through Edit Categories shows in the list once the dialog returns.
+                       AnswerNextDialog(Sub(dialog)
+                                            Dim editing As EditCategories = CType(dialog, EditCategories)
+                                            Assert.True(PumpUntil(Function() editing.lsbCategories.Items.Count = 1))
+                                            editing.txtTitle.Text = "Read later"
+                                            editing.btnSaveChanges.PerformClick()
+                                        End Sub)
+                       first.btnEditCategory.PerformClick()
+                       Assert.Equal("Read later", first.cmbCategories.Items(0).ToString())
                        saved.Add(Download(first))
                        first.Close()
                        ' The second download opens the file and closes the window by itself.
