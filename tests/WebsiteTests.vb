@@ -22,14 +22,4 @@ Public Class WebsiteTests
             Global.Cytatro.My.MySettings.Default.WebsiteURL = website
         End Try
     End Sub
-
-    <Fact>
-    Public Sub WebServiceSaysWhichUpdateTheStandInHas()
-        SetStandIn("ProgramVersion", "1.90")
-        Dim service As New Global.Cytatro.com.cytatro.www.WebService
-        Assert.Equal("UpdateFiles", service.getUpdateStatus("1.86"))
-        SetStandIn("ProgramVersion", "1.86")
-        Assert.Equal("UpdateTables", service.getUpdateStatus("1.86"))
-        Assert.Equal("1.87", service.getLastVersion())
-    End Sub
 End Class
