@@ -27,11 +27,9 @@ Namespace My
             Dim strDir = "CytatroLocal"
 
             ' Set the location of the database. 
-            Dim strFullBasePath = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+            ' It lies beside the executable.
+            Dim strFullBasePath = System.Windows.Forms.Application.StartupPath
             Dim strFullPath As String = Path.Combine(strFullBasePath, strDir)
-            ' CodeBase is a URI ("file:\C:\App" on Windows, "file:/app" under Mono), so the file
-            ' beside the executable is named from the startup folder instead.
-            strFullPath = Path.Combine(System.Windows.Forms.Application.StartupPath, strDir)
             ' SQLite automatically creates the database if it 
             ' does not exist, so you just need to supply a path.
             Dim strSecureConnection As String = String.Format("Data Source={0}", strFullPath)
