@@ -138,7 +138,9 @@ Module StandIn
             head.Append(header & vbCrLf)
         Next
         If reply.SendLength Then head.Append("Content-Length: " & reply.Body.Length & vbCrLf)
-        head.Append("Connection: close" & vbCrLf & vbCrLf)
+        ' Each connection ends after one reply. A client that goes through a proxy reads this from
+        ' Proxy-Connection, and would otherwise reuse the closed connection for its next request.
+        head.Append("Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf)
         Dim headBytes As Byte() = Encoding.ASCII.GetBytes(head.ToString())
         stream.Write(headBytes, 0, headBytes.Length)
         If request.Method = "HEAD" Then Return
