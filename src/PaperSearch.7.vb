@@ -546,7 +546,7 @@ Partial Public Class PaperSearch
 
     Private Sub bgwLoadCaptcha_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwLoadCaptcha.DoWork
         GlobalVars.LastCaptchaLoad = Date.Now
-        prtCurrentCaptchaLoad = Date.Now
+        prtCurrentCaptchaLoad = GlobalVars.LastCaptchaLoad
 
         Dim rgx As Regex
         Dim currentCaptchaUrl As String = String.Empty

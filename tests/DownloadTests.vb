@@ -83,6 +83,14 @@ Public Class DownloadTests
                        Assert.True(PumpUntil(Function() window.lblCaptchaMsg.Text <> "" AndAlso window.imgCaptchaCode.Visible AndAlso Not window.bgwLoadCaptcha.IsBusy))
                        Assert.Equal("کد وارد شده اشتباه است، لطفاً دوباره تلاش کنید", window.lblCaptchaMsg.Text)
                        Assert.NotEqual(firstSession, window.prtSciHubPHPSESSID)
+                       ' The captcha window, activated again while no other window has loaded a captcha, keeps its own.
+                       Dim direct As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       Assert.True(PumpUntil(Function() Form.ActiveForm Is direct))
+                       Dim captchaReloading As Boolean? = Nothing
+                       AddHandler window.Activated, Sub() captchaReloading = window.bgwLoadCaptcha.IsBusy
+                       window.Activate()
+                       Assert.True(PumpUntil(Function() captchaReloading.HasValue))
+                       Assert.False(captchaReloading.Value)
                        Dim line As String = File.ReadAllLines(ReceivedFile).Last(Function(l) l.StartsWith("captcha PHPSESSID=" & window.prtSciHubPHPSESSID & " "))
                        window.txtCaptchaCode.Text = line.Substring(line.IndexOf("code=") + 5)
                        Dim saved As String = Download(window)
@@ -90,7 +98,6 @@ Public Class DownloadTests
                        Assert.StartsWith("%PDF-1.4", pdf)
                        Assert.Contains("(DOI 10.5555/cyt.2015.002) Tj", pdf)
                        ' A window with a direct file loads no captcha when it is activated again.
-                       Dim direct As PaperSearch = FindFile("10.5555/cyt.2015.001")
                        Dim reloading As Boolean? = Nothing
                        AddHandler direct.Activated, Sub() reloading = direct.bgwLoadCaptcha.IsBusy
                        window.Activate()
