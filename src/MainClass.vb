@@ -81,7 +81,8 @@ Public Class MainClass
 
     ''' <summary>
     ''' Replaces the four lookup tables with the text tables from the website or the development
-    ''' folder. Returns False on any exception, with no detail of the cause.
+    ''' folder. Returns False on any exception, with no detail of the cause; the tables are then
+    ''' left as they were, since the whole replacement is one transaction.
     ''' </summary>
     Public Function subUpdateTables() As Boolean
         Dim Result As Boolean = False
@@ -120,6 +121,7 @@ Public Class MainClass
 
             Using SqlConn As New System.Data.SQLite.SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                 SqlConn.Open()
+                Dim SqlTrans As System.Data.SQLite.SQLiteTransaction = SqlConn.BeginTransaction()
 
                 Dim SqlComm As New System.Data.SQLite.SQLiteCommand(SqlConn)
 
@@ -142,9 +144,9 @@ Public Class MainClass
                 End Using
 
                 ' Rows are split on line feed only. Trim below removes the carriage return left by
-                ' CRLF line ends. A trailing line feed yields a final empty line, which becomes
-                ' its own row.
-                arrLinesSupportedSites = strTblSupportedSites.Split(LinesPerSplit)
+                ' CRLF line ends. Line breaks at the end of the file are trimmed first, so they
+                ' give no empty row.
+                arrLinesSupportedSites = strTblSupportedSites.TrimEnd().Split(LinesPerSplit)
 
                 ' The column count is taken from the first line only. A later line with more
                 ' fields than the array width raises an exception, which the Catch turns into
@@ -190,7 +192,7 @@ Public Class MainClass
                     strTblMatchStrings = TxtTabel2Name.DownloadString(strUrl & "tblMatchStrings.txt")
                 End Using
 
-                arrLinesMatchStrings = strTblMatchStrings.Split(LinesPerSplit)
+                arrLinesMatchStrings = strTblMatchStrings.TrimEnd().Split(LinesPerSplit)
 
                 For Each kvp In arrLinesMatchStrings
                     ItemLeght = kvp.Split(StringsPerSplit).Length
@@ -233,7 +235,7 @@ Public Class MainClass
                     strTblServers = TxtTabel1Name.DownloadString(strUrl & "tblServers.txt")
                 End Using
 
-                arrLinesServers = strTblServers.Split(LinesPerSplit)
+                arrLinesServers = strTblServers.TrimEnd().Split(LinesPerSplit)
 
                 For Each kvp In arrLinesServers
                     ItemLeght = kvp.Split(StringsPerSplit).Length
@@ -275,7 +277,7 @@ Public Class MainClass
                     strTblMirrors = TxtTabel1Name.DownloadString(strUrl & "tblMirrors.txt")
                 End Using
 
-                arrLinesMirrors = strTblMirrors.Split(LinesPerSplit)
+                arrLinesMirrors = strTblMirrors.TrimEnd().Split(LinesPerSplit)
 
                 For Each kvp In arrLinesMirrors
                     ItemLeght = kvp.Split(StringsPerSplit).Length
@@ -311,6 +313,7 @@ Public Class MainClass
                     LoopId += 1
                 Next
 
+                SqlTrans.Commit()
             End Using
 
             Result = True

@@ -11,9 +11,8 @@ Public Class WebsiteTests
     End Sub
 
     <Fact>
-    Public Sub UpdateTablesFailsWhenATableCannotBeFetched()
-        FreshDatabase()
-        EnsureStarted()
+    Public Sub UpdateTablesFailsWhenATableCannotBeFetchedAndKeepsTheOldTables()
+        FreshTables()
         Dim website As String = Global.Cytatro.My.MySettings.Default.WebsiteURL
         Global.Cytatro.My.MySettings.Default.WebsiteURL = "http://www.gone.example"
         Try
@@ -21,5 +20,7 @@ Public Class WebsiteTests
         Finally
             Global.Cytatro.My.MySettings.Default.WebsiteURL = website
         End Try
+        Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblSupportedSites"))
+        Assert.Equal(27L, Scalar("SELECT COUNT(*) FROM tblMatchStrings"))
     End Sub
 End Class
