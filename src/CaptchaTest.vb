@@ -34,7 +34,7 @@ Public Class CaptchaTest
         Dim Start As Integer
         Dim tmpImage As Image
 
-        ' Any failure ends in the empty Catch, so the form opens with no image and no message.
+        ' Any failure ends in the Catch, which shows its message; the form opens with no image.
         Try
             Dim captchaCookieContainer As New CookieContainer
             ' Cookies are sent only once a value exists. On the first load both are empty and the
@@ -55,8 +55,8 @@ Public Class CaptchaTest
             Dim CaptchaImageResponse As HttpWebResponse = DirectCast(CaptchaImageRequest.GetResponse(), HttpWebResponse)
 
             'Get the cookies
-            Dim CookieString As String = CaptchaImageResponse.Headers("Set-Cookie").ToString
-            ' If the response has no Set-Cookie header, the line above throws. The lazy group
+            Dim CookieString As String = If(CaptchaImageResponse.Headers("Set-Cookie"), "")
+            ' With no Set-Cookie header no cookie is matched and both values stay. The lazy group
             ' stops at the first semicolon, so a cookie with no trailing semicolon is not matched
             ' and the old value is kept.
             Dim objRegExp As New Regex("__cfduid=(.*?);")
@@ -80,11 +80,12 @@ Public Class CaptchaTest
             Start = 0
 
             While ReadBytes > 0
-                ' The buffer holds 60001 bytes and each call asks for 4096, so a read starting
-                ' after byte 55905 fails.
-                ReadBytes = CaptchaImageResponse.GetResponseStream().Read(Bytes, Start, 4096)
+                ' The buffer holds 60001 bytes and each call asks for at most 4096, never past its
+                ' end; a larger image is cut off there.
+                ReadBytes = CaptchaImageResponse.GetResponseStream().Read(Bytes, Start, Math.Min(4096, Bytes.Length - Start))
                 Start += ReadBytes
             End While
+            CaptchaImageResponse.Close()
 
             'Create a jpg fromt the bytes
             JpegStream = New MemoryStream(Bytes)
@@ -92,7 +93,7 @@ Public Class CaptchaTest
             PictureBox1.Image = tmpImage
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -129,13 +130,14 @@ Public Class CaptchaTest
             swRequestWriter.Close()
 
             'Get the response from the server.
-            Dim response As WebResponse = request.GetResponse()
+            Using response As WebResponse = request.GetResponse()
 
-            ' Get the stream containing content returned by the server.
-            Dim buff As Byte() = New Byte(5) {}
-            ' Five bytes are enough to hold the "%PDF-" header that opens every PDF file.
-            Dim read1 As Integer = response.GetResponseStream().Read(buff, 0, 5)
-            Dim strData As String = Encoding.UTF8.GetString(buff, 0, 5)
+                ' Get the stream containing content returned by the server.
+                Dim buff As Byte() = New Byte(5) {}
+                ' Five bytes are enough to hold the "%PDF-" header that opens every PDF file.
+                Dim read1 As Integer = response.GetResponseStream().Read(buff, 0, 5)
+                Dim strData As String = Encoding.UTF8.GetString(buff, 0, 5)
+            End Using
 
         Catch ex As Exception
 
@@ -189,14 +191,15 @@ Public Class CaptchaTest
     Private Function GetResponseString(ByVal url As String) As String
 
         Dim strPostData As String = String.Format("captcha_code={0}", TextBox2.Text)
-        Dim Request As HttpWebRequest = DirectCast(WebRequest.Create(strURL), HttpWebRequest)
+        Dim Request As HttpWebRequest = DirectCast(WebRequest.Create(url), HttpWebRequest)
 
+        ' The cookies are registered for the host the answer is posted to, so they are sent.
         Dim PostcookieContainer As New CookieContainer
         If Not prtCfduid = "" Then
-            PostcookieContainer.Add(New Uri(strCaptchaImageURL), New Cookie("__cfduid", prtCfduid))
+            PostcookieContainer.Add(New Uri(url), New Cookie("__cfduid", prtCfduid))
         End If
         If Not prtPHPSESSID = "" Then
-            PostcookieContainer.Add(New Uri(strCaptchaImageURL), New Cookie("PHPSESSID", prtPHPSESSID))
+            PostcookieContainer.Add(New Uri(url), New Cookie("PHPSESSID", prtPHPSESSID))
         End If
 
         Request.Method = "POST"

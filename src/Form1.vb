@@ -8,10 +8,11 @@ Imports System.Net
 Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' Cleared first so an old page or error message is not read as the new result.
-        ' RunWorkerAsync throws if a download is still running.
+        ' Cleared first so an old page or error message is not read as the new result. A click
+        ' while a download is still running starts none, and the URL goes to the worker as its
+        ' argument, so the worker never reads the text box.
         TextBox2.Text = ""
-        BackgroundWorker1.RunWorkerAsync()
+        If Not BackgroundWorker1.IsBusy Then BackgroundWorker1.RunWorkerAsync(TextBox1.Text.Trim)
 
     End Sub
 
@@ -32,18 +33,18 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
-        Dim CytatroConnection As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-        CytatroConnection.Open()
-        Dim sCommand As New SQLiteCommand(CytatroConnection)
-        sCommand.CommandText = "SELECT * FROM tblSupportedSites;"
-        Dim sReader As SQLiteDataReader
-        sReader = sCommand.ExecuteReader()
+        Using CytatroConnection As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+            CytatroConnection.Open()
+            Dim sCommand As New SQLiteCommand(CytatroConnection)
+            sCommand.CommandText = "SELECT * FROM tblSupportedSites;"
+            Dim sReader As SQLiteDataReader
+            sReader = sCommand.ExecuteReader()
 
-        While (sReader.Read) = True
-        End While
+            While (sReader.Read) = True
+            End While
 
-        sReader.Close()
-        CytatroConnection.Close()
+            sReader.Close()
+        End Using
 
     End Sub
 
@@ -61,7 +62,7 @@ Public Class Form1
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim strBaseUrl = ""
-        strBaseUrl = TextBox1.Text.Trim
+        strBaseUrl = e.Argument
 
         '  Get the URL from user as user input
         '  Read the entire webpage (URL) as HTML code 
@@ -89,15 +90,15 @@ Public Class Form1
             ' Known failures are told apart by exact English message text; any other message,
             ' including a translated one, is shown as is.
             If ex.Message = "Invalid URI: The hostname could not be parsed." Then
-                TextBox2.Text = "<center>لینک سایت یا وبلاگتان را اشتباه وارد کرده اید !!</center>"
+                Me.Invoke(New Action(Sub() TextBox2.Text = "<center>لینک سایت یا وبلاگتان را اشتباه وارد کرده اید !!</center>"))
             ElseIf ex.Message.IndexOf("The remote name could not be resolved:") > -1 Then
-                TextBox2.Text = "<center>چنین آدرسی پیدا نشد !!</center>"
+                Me.Invoke(New Action(Sub() TextBox2.Text = "<center>چنین آدرسی پیدا نشد !!</center>"))
             ElseIf ex.Message = "The remote server returned an error: (404) Not Found." Then
-                TextBox2.Text = "<center>چنین آدرسی پیدا نشد !!</center>"
+                Me.Invoke(New Action(Sub() TextBox2.Text = "<center>چنین آدرسی پیدا نشد !!</center>"))
             ElseIf ex.Message = "The URI prefix is not recognized." Then
-                TextBox2.Text = "<center>لطفاً آدرس سایت را به طور کامل وارد نمایید !!</center>"
+                Me.Invoke(New Action(Sub() TextBox2.Text = "<center>لطفاً آدرس سایت را به طور کامل وارد نمایید !!</center>"))
             ElseIf ex.Message = "The underlying connection was closed: An unexpected error occurred on a receive." Then
-                TextBox2.Text = "<center>متاسفانه سرور در حال حاضر از دسترس خارج شده است، لطفاً بعداً امتحان کنید.</center>"
+                Me.Invoke(New Action(Sub() TextBox2.Text = "<center>متاسفانه سرور در حال حاضر از دسترس خارج شده است، لطفاً بعداً امتحان کنید.</center>"))
             Else
                 Me.Invoke(New Action(Sub() TextBox2.Text = ex.Message))
             End If
@@ -122,12 +123,12 @@ Public Class Form1
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Try
-            ' "../" resolves against the current working directory, not the program folder; the
-            ' app exits only if the updater starts.
-            Process.Start(System.IO.Path.GetFullPath("../") & "Updater\CytatroUpdater.exe")
+            ' The updater lies beside the program folder, whatever the working directory; the app
+            ' exits only if the updater starts.
+            Process.Start(System.IO.Path.GetFullPath(System.IO.Path.Combine(Application.StartupPath, "..", "Updater", "CytatroUpdater.exe")))
             Application.Exit()
         Catch ex As Exception
-            Console.WriteLine(ex.Message)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub

@@ -10,11 +10,12 @@ Public Class Form2
         ' which may differ from the printed StartupPath.
         Dim fileName As String = "ms-banner.pdf", myStringWebResource As String = Nothing
         ' Create a new WebClient instance.
-        Dim myWebClient As New System.Net.WebClient()
-        myStringWebResource = remoteUri
-        Console.WriteLine("Downloading File ""{0}"" from ""{1}"" ......." & vbCr & vbCr, fileName, myStringWebResource)
-        ' Download the Web resource and save it into the current filesystem folder.
-        myWebClient.DownloadFile(myStringWebResource, fileName)
+        Using myWebClient As New System.Net.WebClient()
+            myStringWebResource = remoteUri
+            Console.WriteLine("Downloading File ""{0}"" from ""{1}"" ......." & vbCr & vbCr, fileName, myStringWebResource)
+            ' Download the Web resource and save it into the current filesystem folder.
+            myWebClient.DownloadFile(myStringWebResource, fileName)
+        End Using
         Console.WriteLine("Successfully Downloaded file ""{0}"" from ""{1}""", fileName, myStringWebResource)
         Console.WriteLine(vbCr & "Downloaded file saved in the following file system folder:" & vbCr & vbTab & Application.StartupPath)
 

@@ -8,7 +8,7 @@ Public Class Form3
 
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        BackgroundWorker1.RunWorkerAsync()
+        If Not BackgroundWorker1.IsBusy Then BackgroundWorker1.RunWorkerAsync()
         Console.WriteLine("Button Clicked")
     End Sub
 
@@ -30,25 +30,25 @@ Public Class Form3
             Dim uriSite As Uri = New Uri(fileURL)
             Dim Request As HttpWebRequest = HttpWebRequest.Create(uriSite)
             Dim Response As HttpWebResponse = Request.GetResponse()
-            Response.Close()
-            ' ContentLength is the size the server reports. It sizes the buffer and scales the
-            ' progress.
+            ' ContentLength is the size the server reports, -1 when it sends none. It scales the
+            ' progress, and is read before the response is closed.
             FileSize = Response.ContentLength
+            Response.Close()
 
             Using client = New WebClient()
                 Using stream = client.OpenRead(New Uri(fileURL))
                     Using output = New FileStream(strFilename, FileMode.Create, FileAccess.Write, FileShare.None)
                         Dim read As Integer = 0
-                        Dim stuff As Byte() = New Byte(FileSize - 1) {}
+                        Dim stuff As Byte() = New Byte(4095) {}
                         ' The helper assigns read inside the condition. Read returns 0 only at end
                         ' of stream, which ends the loop.
                         While (InlineAssignHelper(read, stream.Read(stuff, 0, stuff.Length))) > 0
                             output.Write(stuff, 0, read)
                             BytesRead += read
-                            ' Percent is bytes read over the buffer length, which equals FileSize.
-                            ' For example, 250000 of 1000000 bytes gives 25.
-                            Dim intPctComplete As Integer = Math.Truncate((CType(BytesRead, Double) / CType(stuff.Length, Double)) * 100)
-                            BackgroundWorker1.ReportProgress(intPctComplete)
+                            ' Percent is bytes read over FileSize. For example, 250000 of 1000000
+                            ' bytes gives 25. With no size known no progress is reported.
+                            Dim intPctComplete As Integer = Math.Truncate((CType(BytesRead, Double) / CType(FileSize, Double)) * 100)
+                            If FileSize > 0 Then BackgroundWorker1.ReportProgress(intPctComplete)
                         End While
                         output.Close()
 
@@ -73,6 +73,10 @@ Public Class Form3
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        MessageBox.Show("File download complete")
+        If e.Error Is Nothing Then
+            MessageBox.Show("File download complete")
+        Else
+            MessageBox.Show(e.Error.Message)
+        End If
     End Sub
 End Class

@@ -16,10 +16,12 @@ Public Class Test1
 
     ''' <summary>
     ''' DoWork runs off the UI thread, so the label is changed through Invoke. With late binding,
-    ''' "0" + 1 becomes 1, and five passes one second apart end at "5".
+    ''' "0" + 1 becomes 1, and five passes one second apart end at "5". A closed form ends the
+    ''' passes, since a disposed form takes no Invoke.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         For i As Integer = 1 To 5
+            If Me.IsDisposed Then Exit For
             Me.Invoke(New Action(Sub()
                                      Label1.Text += 1
                                  End Sub))
@@ -36,6 +38,7 @@ Public Class Test1
     ''' from Load.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If Me.IsDisposed Then Exit Sub
         Me.Invoke(New Action(Sub()
                                  Label1.Text = "Completed !!"
                              End Sub))

@@ -22,14 +22,19 @@ Public Class WebRequestTest
     Private Sub subFetchServer()
         Dim sr As StreamReader
         Try
-            Dim request As HttpWebRequest = DirectCast(WebRequest.Create(Me.txtURL.Text), HttpWebRequest)
+            ' The text box is read on the UI thread, which owns it.
+            Dim request As HttpWebRequest = DirectCast(WebRequest.Create(CStr(Me.Invoke(New Func(Of String)(Function() Me.txtURL.Text)))), HttpWebRequest)
             request.KeepAlive = False
             ' Milliseconds, so 30000 is 30 seconds for GetResponse to finish.
             request.Timeout = 30000
-            Dim response As WebResponse = request.GetResponse()
-            Dim responseStream As Stream = response.GetResponseStream()
-            sr = New StreamReader(responseStream)
-            Dim strResponse As String = sr.ReadToEnd()
+            Dim strResponse As String
+            ' Closing the response closes its stream and frees the connection, also after a
+            ' failed read.
+            Using response As WebResponse = request.GetResponse()
+                Dim responseStream As Stream = response.GetResponseStream()
+                sr = New StreamReader(responseStream)
+                strResponse = sr.ReadToEnd()
+            End Using
 
             ' Controls must be updated on the UI thread, so each result goes through Invoke.
             Me.Invoke(New Action(Sub()
