@@ -7,19 +7,25 @@ Imports System.Data.SQLite
 Public Class Cytatro
     Dim pfc As New PrivateFontCollection
     Dim strIsServerSynched As Boolean
+    Dim ungerfonPtr As IntPtr
     ''' <summary>
     ''' Copies the embedded font to unmanaged memory because AddMemoryFont takes a pointer and a
-    ''' length. The loaded face is read later as pfc.Families(0).
+    ''' length. The loaded face is read later as pfc.Families(0). The collection reads that memory
+    ''' as long as it lives, so both are released when the form closes.
     ''' </summary>
     Public Sub InitMoshYekanFont()
         Dim fontdata As Byte() = My.Resources.MoshYekan
         Dim dataLen As Integer = My.Resources.MoshYekan.Length
-        Dim ungerfonPtr As IntPtr = Marshal.AllocCoTaskMem(dataLen)
+        ungerfonPtr = Marshal.AllocCoTaskMem(dataLen)
         Marshal.Copy(fontdata, 0, ungerfonPtr, dataLen)
         pfc.AddMemoryFont(ungerfonPtr, dataLen)
         RefreshFontMap(pfc)
-        Marshal.FreeCoTaskMem(ungerfonPtr)
 
+    End Sub
+
+    Private Sub Cytatro_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        pfc.Dispose()
+        Marshal.FreeCoTaskMem(ungerfonPtr)
     End Sub
 
     Private Sub Home_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -161,8 +167,8 @@ Public Class Cytatro
                     Try
                         ' Cooperative lock: while another writer holds
                         ' GlobalVars.isDatabaseLocked, wait a random 10 to 300 ms, then take it.
-                        ' Any exception in the Try repeats the whole attempt, so the outer loop
-                        ' ends only after a successful insert.
+                        ' An exception in the Try releases the flag and drops this insert, so a
+                        ' lasting error neither blocks later writers nor repeats forever.
                         While (GlobalVars.isDatabaseLocked)
                             Dim r As New Random()
                             Thread.Sleep(r.Next(10, 300))
@@ -182,6 +188,8 @@ Public Class Cytatro
                         GlobalVars.isDatabaseLocked = False
                         Exit While
                     Catch ex As Exception
+                        GlobalVars.isDatabaseLocked = False
+                        Exit While
                     End Try
                 End While
 
@@ -225,7 +233,7 @@ Public Class Cytatro
                 Dim adsSplited() As String = ads.Split(";")
                 My.Settings.AdsImageURL = adsSplited(0).Replace("%SemiCol%", ";")
                 My.Settings.AdsDestinationURL = adsSplited(1).Replace("%SemiCol%", ";")
-                pbxAdsBanner.Load(My.Settings.AdsImageURL)
+                Me.Invoke(DirectCast(Sub() pbxAdsBanner.Load(My.Settings.AdsImageURL), Action))
                 ' Moves the beta note up by the 100-pixel banner height. Every call that finds ads
                 ' moves it another 100.
                 Me.Invoke(DirectCast(Sub() lblBetaMsg.Location = New Point(lblBetaMsg.Location.X, Convert.ToInt32(lblBetaMsg.Location.Y - 100)), Action))
@@ -487,6 +495,8 @@ Public Class Cytatro
                 GlobalVars.isDatabaseLocked = False
                 Exit While
             Catch ex As Exception
+                GlobalVars.isDatabaseLocked = False
+                Exit While
             End Try
         End While
 
@@ -536,7 +546,7 @@ Public Class Cytatro
         While (True)
             Try
                 ' Same wait, set, write, clear pattern as the first-run insert; an exception
-                ' retries until both updates succeed.
+                ' releases the flag and gives up.
                 While (GlobalVars.isDatabaseLocked)
                     Dim r As New Random()
                     Thread.Sleep(r.Next(10, 300))
@@ -557,6 +567,8 @@ Public Class Cytatro
                 GlobalVars.isDatabaseLocked = False
                 Exit While
             Catch ex As Exception
+                GlobalVars.isDatabaseLocked = False
+                Exit While
             End Try
         End While
 
@@ -703,6 +715,8 @@ Public Class Cytatro
                     GlobalVars.isDatabaseLocked = False
                     Exit While
                 Catch ex As Exception
+                    GlobalVars.isDatabaseLocked = False
+                    Exit While
                 End Try
             End While
         Else
@@ -740,6 +754,8 @@ Public Class Cytatro
                     GlobalVars.isDatabaseLocked = False
                     Exit While
                 Catch ex As Exception
+                    GlobalVars.isDatabaseLocked = False
+                    Exit While
                 End Try
             End While
 
@@ -754,7 +770,9 @@ Public Class Cytatro
     End Sub
 
     Private Sub bgwServerCloseSynchronization_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwServerCloseSynchronization.RunWorkerCompleted
-        If (e.Result = True) Then
+        ' e.Result rethrows the worker's exception, so it is read only when the worker ended
+        ' without one.
+        If (e.Error Is Nothing AndAlso e.Result = True) Then
             ' Sync done
         Else
             ' Sync error
@@ -816,6 +834,8 @@ Public Class Cytatro
                 GlobalVars.isDatabaseLocked = False
                 Exit While
             Catch ex As Exception
+                GlobalVars.isDatabaseLocked = False
+                Exit While
             End Try
         End While
 

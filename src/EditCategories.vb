@@ -6,16 +6,21 @@ Public Class EditCategories
     Private bitFlagTemp As Boolean
 
     Dim pfc As New System.Drawing.Text.PrivateFontCollection
+    Dim memPointer As IntPtr
 
     Public Sub InitMoshYekanFont()
         Dim fontLength As Integer = My.Resources.MoshYekan.Length
         Dim data As Byte() = My.Resources.MoshYekan
         ' AddMemoryFont takes a pointer, so the resource bytes are copied to unmanaged memory
-        ' first.
-        Dim memPointer As IntPtr = Marshal.AllocCoTaskMem(fontLength)
+        ' first. pfc reads that memory as long as it lives, so both are released on close.
+        memPointer = Marshal.AllocCoTaskMem(fontLength)
         Marshal.Copy(data, 0, memPointer, fontLength)
         pfc.AddMemoryFont(memPointer, fontLength)
         RefreshFontMap(pfc)
+    End Sub
+
+    Private Sub EditCategories_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        pfc.Dispose()
         Marshal.FreeCoTaskMem(memPointer)
     End Sub
 
@@ -44,15 +49,18 @@ Public Class EditCategories
     End Sub
 
     ''' <summary>
-    ''' Also runs when the NewCategory dialog closes, so the list shows what it added.
+    ''' Runs once when the form is first shown, not on each activation, so unsaved edits in the
+    ''' text boxes survive a switch to another window. The NewCategory button rebuilds the list
+    ''' itself.
     ''' </summary>
-    Private Sub EditCategories_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub EditCategories_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         subInitCategoriesListBox()
     End Sub
 
     Private Sub btnNewCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewCategory.Click
         Dim objNewCategory As New NewCategory
         objNewCategory.ShowDialog()
+        subInitCategoriesListBox()
     End Sub
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
@@ -191,11 +199,13 @@ Public Class EditCategories
 
             txtTitle.Text = ""
             txtPath.Text = ""
+            objConnectionOffline.Close()
         End If
     End Sub
 
     Private Sub btnSaveChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveChanges.Click
-        If lsbCategories.Items.Count > 0 Then
+        ' An empty title or path is refused, as when leaving a row in the list.
+        If lsbCategories.Items.Count > 0 And txtTitle.Text.Trim <> "" And txtPath.Text <> "" Then
             Dim intCurrentCategoryId As Integer = CInt(CType(lsbCategories.Items(prtCurrentCategoryIndex), Web.UI.WebControls.ListItem).Value)
 
             Dim objConnectionOffline As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
@@ -218,6 +228,8 @@ Public Class EditCategories
             objConnectionOffline.Close()
 
             Me.Close()
+        Else
+            MessageBox.Show("عنوان دسته و محل ذخیره‌سازی نمی‌توانند خالی باشند", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
     End Sub
 

@@ -4,6 +4,7 @@ Imports System.Data.SQLite
 
 Public Class NewCategory
     Dim pfc As New PrivateFontCollection
+    Dim pbFont As IntPtr
 
 
     Private Sub NewCategory_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -16,14 +17,20 @@ Public Class NewCategory
         lblPath.Font = New Font(pfc.Families(0), "11")
     End Sub
 
+    ''' <summary>
+    ''' pfc reads the font memory as long as it lives, so both are released when the form closes.
+    ''' </summary>
     Public Sub InitMoshYekanFont()
-        Dim pbFont As IntPtr
         Dim dim0 As Int32 = My.Resources.MoshYekan.Length
         Dim dim1() As Byte = My.Resources.MoshYekan
         pbFont = Marshal.AllocCoTaskMem(dim0)
         Marshal.Copy(dim1, 0, pbFont, dim0)
         pfc.AddMemoryFont(pbFont, dim0)
         RefreshFontMap(pfc)
+    End Sub
+
+    Private Sub NewCategory_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        pfc.Dispose()
         Marshal.FreeCoTaskMem(pbFont)
     End Sub
 
@@ -43,34 +50,34 @@ Public Class NewCategory
             Dim idOfLastCategory As Integer
             Dim orderOfLastCategory As Integer
 
-            Dim cn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-            cn.Open()
+            Using cn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                cn.Open()
 
-            Dim cm As New SQLiteCommand(cn)
-            cm.CommandText = "SELECT * FROM tblCategories ORDER BY Id DESC LIMIT 1;"
-            Dim rd As SQLiteDataReader = cm.ExecuteReader()
-            ' LIMIT 1 makes this loop run at most once; with no rows the variable keeps 0.
-            While rd.Read()
-                idOfLastCategory = rd("id")
-            End While
-            rd.Close()
+                Dim cm As New SQLiteCommand(cn)
+                cm.CommandText = "SELECT * FROM tblCategories ORDER BY Id DESC LIMIT 1;"
+                Dim rd As SQLiteDataReader = cm.ExecuteReader()
+                ' LIMIT 1 makes this loop run at most once; with no rows the variable keeps 0.
+                While rd.Read()
+                    idOfLastCategory = rd("id")
+                End While
+                rd.Close()
 
-            cm.CommandText = "SELECT * FROM tblCategories ORDER BY OrderInList DESC LIMIT 1;"
-            rd = cm.ExecuteReader()
-            While rd.Read()
-                orderOfLastCategory = rd("OrderInList")
-            End While
-            rd.Close()
+                cm.CommandText = "SELECT * FROM tblCategories ORDER BY OrderInList DESC LIMIT 1;"
+                rd = cm.ExecuteReader()
+                While rd.Read()
+                    orderOfLastCategory = rd("OrderInList")
+                End While
+                rd.Close()
 
-            ' Id and order are each one past the highest found, so the new category goes last.
-            ' Example: highest Id 7 and highest OrderInList 3 give Id 8 and order 4; on an empty
-            ' table both stay 0 and become 1.
-            cm.CommandText = "INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (" & (idOfLastCategory + 1) & ",@Title,@Title,@Path,@Path," & (orderOfLastCategory + 1) & "," & (orderOfLastCategory + 1) & ",0,1,1,1);"
-            cm.Parameters.AddWithValue("@Title", txtTitle.Text)
-            cm.Parameters.AddWithValue("@Path", txtPath.Text)
-            cm.ExecuteNonQuery()
+                ' Id and order are each one past the highest found, so the new category goes last.
+                ' Example: highest Id 7 and highest OrderInList 3 give Id 8 and order 4; on an empty
+                ' table both stay 0 and become 1.
+                cm.CommandText = "INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (" & (idOfLastCategory + 1) & ",@Title,@Title,@Path,@Path," & (orderOfLastCategory + 1) & "," & (orderOfLastCategory + 1) & ",0,1,1,1);"
+                cm.Parameters.AddWithValue("@Title", txtTitle.Text)
+                cm.Parameters.AddWithValue("@Path", txtPath.Text)
+                cm.ExecuteNonQuery()
 
-            cn.Close()
+            End Using
 
             Me.Close()
         Else

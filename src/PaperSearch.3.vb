@@ -55,8 +55,7 @@ Partial Public Class PaperSearch
 
         ' Incrementing the NumOfSearches and NumOfSearchesTemp in tblStatistics
         Do
-            ' Any exception retries the whole update. The loop ends only after ExecuteNonQuery
-            ' returns.
+            ' An exception releases the flag and drops the update, so the loop ends either way.
             Try
                 ' Double cheking whether the database is locked or not. Sometimes it happens, that this thread is busy but the worker is called again
                 Do While isDatabaseLocked
@@ -82,7 +81,8 @@ Partial Public Class PaperSearch
 
                 Exit Do
             Catch ex As Exception
-
+                isDatabaseLocked = False
+                Exit Do
             End Try
         Loop
     End Sub
@@ -134,7 +134,8 @@ Partial Public Class PaperSearch
 
                     Exit Do
                 Catch ex As Exception
-
+                    isDatabaseLocked = False
+                    Exit Do
                 End Try
             Loop
 
@@ -201,9 +202,9 @@ Partial Public Class PaperSearch
                 ' Replace is case sensitive and removes this exact prefix wherever it appears.
                 prtSearchInput = prtSearchInput.Replace("http://dx.doi.org/", "")
                 ' Example: "doi: 10.1000/xyz" becomes "DOI: 10.1000/xyz", then "10.1000/xyz".
-                ' Every lowercase "doi" in the input is uppercased, not just the prefix.
+                ' Only the prefix is uppercased, in whatever case it was typed.
                 If prtSearchInput.ToLower.IndexOf("doi") = 0 Then
-                    prtSearchInput = prtSearchInput.Replace("doi", "DOI")
+                    prtSearchInput = "DOI" & prtSearchInput.Substring(3)
                     prtSearchInput = prtSearchInput.Replace("DOI : ", "").Replace("DOI: ", "").Replace("DOI :", "").Replace("DOI:", "").Replace("DOI ", "")
                     ' Handles input with no separator, for example "DOI10.1000/xyz" becomes
                     ' "10.1000/xyz".
@@ -474,6 +475,7 @@ Partial Public Class PaperSearch
                                     Dim dataStream As Stream = ex.Response.GetResponseStream()
                                     Dim reader3 As New StreamReader(dataStream)
                                     prtFetchedHtmlCode = reader3.ReadToEnd
+                                    ex.Response.Close()
                                     prtFetchedHtmlCode = prtFetchedHtmlCode.Replace(Chr(34), "'")
 
                                     Dim RegEx2 As New Regex(reader("Regex"))
@@ -545,7 +547,8 @@ Partial Public Class PaperSearch
 
                     Exit Do
                 Catch ex As Exception
-
+                    isDatabaseLocked = False
+                    Exit Do
                 End Try
             Loop
         End If

@@ -145,10 +145,10 @@ Partial Public Class PaperSearch
         End If
 
         If prtFirstPage <> "-1" Or prtLastPage <> "-1" Then
-            If prtLastPage <> "-1" Then
+            If prtFirstPage <> "-1" And prtLastPage <> "-1" Then
                 subDetailsOfTheFile &= "Pages: " & prtFirstPage & " - " & prtLastPage & ControlChars.CrLf & ControlChars.CrLf
             Else
-                subDetailsOfTheFile &= "Page: " & prtFirstPage & ControlChars.CrLf & ControlChars.CrLf
+                subDetailsOfTheFile &= "Page: " & If(prtFirstPage <> "-1", prtFirstPage, prtLastPage) & ControlChars.CrLf & ControlChars.CrLf
             End If
         End If
 
@@ -310,18 +310,21 @@ Partial Public Class PaperSearch
 
     Private Sub bgwFetchDownloadPage_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwFetchDownloadPage.RunWorkerCompleted
 
-        If e.Result = "Cancelled" Then
+        ' e.Result rethrows the worker's own exception, which is turned into an error result here.
+        ' With no active server the result stays Nothing, and it ends on the error panel too.
+        Dim strResult As String = If(e.Error Is Nothing, e.Result, "Exception Error: " & e.Error.Message)
+        If strResult = "Cancelled" Then
             Exit Sub
         End If
 
-        If e.Result = "Success" Then
+        If strResult = "Success" Then
 
             lblSearchFile.Text = "فایل مقاله یافت شد، آماده‌سازی لینک دانلود"
             If bgwConnectToMirrors.IsBusy = False Then
                 bgwConnectToMirrors.RunWorkerAsync()
             End If
 
-        ElseIf e.Result = "Fail" Then
+        ElseIf strResult = "Fail" Then
 
             pnlSearchFileSuccess.Visible = False
             pnlSearchFileError.Visible = True
@@ -332,13 +335,15 @@ Partial Public Class PaperSearch
             Me.AcceptButton = btnCloseWindow
             btnCloseWindow.Focus()
 
-        ElseIf e.Result = "TimeOut" Then
+        ElseIf strResult = "TimeOut" Then
 
             subEnablePanel("SearchFileTimeOut")
 
-        ElseIf e.Result.ToString.IndexOf("Error") > -1 Then
+        Else
 
-
+            btnCloseWindow.Visible = False
+            btnRetry1.Visible = True
+            subEnablePanel("SearchFileError")
         End If
 
     End Sub
@@ -462,7 +467,8 @@ Partial Public Class PaperSearch
                     Dim intCount As Integer
                     Dim subStrPathIndex0 As String = String.Empty
 
-                    cmbCategories.Items.Clear()
+                    ' The list is filled on the UI thread, which owns the controls.
+                    Me.Invoke(DirectCast(Sub() cmbCategories.Items.Clear(), Action))
                     intCount = 0
                     While reader.Read()
                         If (bgwConnectToMirrors.CancellationPending = True) Then
@@ -475,17 +481,17 @@ Partial Public Class PaperSearch
                         If intCount = 0 Then
                             subStrPathIndex0 = reader("Path")
                         End If
-                        cmbCategories.Items.Insert(intCount, New System.Web.UI.WebControls.ListItem(reader("Title"), reader("Id")))
+                        Me.Invoke(DirectCast(Sub() cmbCategories.Items.Insert(intCount, New System.Web.UI.WebControls.ListItem(reader("Title"), reader("Id"))), Action))
 
                         ' If several rows are marked IsDefault, the last one read stays selected.
                         If reader("IsDefault") = True Then
-                            cmbCategories.SelectedIndex = intCount
-                            txtShowSaveToPath.Text = reader("Path")
+                            Me.Invoke(DirectCast(Sub() cmbCategories.SelectedIndex = intCount, Action))
+                            Me.Invoke(DirectCast(Sub() txtShowSaveToPath.Text = reader("Path"), Action))
                         End If
                         intCount += 1
 
                     End While
-                    subFixCmbCategories(subStrPathIndex0)
+                    Me.Invoke(DirectCast(Sub() subFixCmbCategories(subStrPathIndex0), Action))
 
                 End If
             End Using
@@ -558,9 +564,9 @@ Partial Public Class PaperSearch
 
             End If
 
-            ' This loop repeats until the statistics row is updated. GlobalVars.isDatabaseLocked
-            ' serialises writers, and each wait is a random 10 to 299 ms. It runs on the UI
-            ' thread, so the form does not respond while it waits.
+            ' This loop ends once the statistics row is updated or the update fails.
+            ' GlobalVars.isDatabaseLocked serialises writers, and each wait is a random 10 to 299
+            ' ms. It runs on the UI thread, so the form does not respond while it waits.
             Do
 
                 Try
@@ -591,9 +597,10 @@ Partial Public Class PaperSearch
                     Exit Do 'Exit Loop Because Record is Updated Successfully
 
                 Catch exp As Exception
-                    ' The flag is released before the next attempt, so a failed update does not
-                    ' block other writers.
+                    ' The flag is released and the update dropped, so a failed update neither
+                    ' blocks other writers nor repeats without end.
                     GlobalVars.isDatabaseLocked = False
+                    Exit Do
                 End Try
             Loop
 

@@ -128,6 +128,7 @@ Partial Public Class PaperSearch
                     Dim data As IO.Stream = ex.Response.GetResponseStream()
                     Dim reader As New IO.StreamReader(data)
                     myHtmlStringBuilder.Append(reader.ReadToEnd())
+                    ex.Response.Close()
 
                     myHtmlStringBuilder.Replace(Chr(34), "'")
                     htmlstring = myHtmlStringBuilder.ToString() 'here I got the response' 
@@ -186,8 +187,8 @@ Partial Public Class PaperSearch
                 ' Every write in this method follows the same handshake on
                 ' GlobalVars.isDatabaseLocked. It waits in random 10 to 299 ms steps while the
                 ' flag is set (Random.Next excludes the upper bound), takes the flag, writes on a
-                ' fresh connection, then releases it. Any exception restarts the whole attempt, so
-                ' the loop exits only once the write succeeds.
+                ' fresh connection, then releases it. An exception releases the flag and drops
+                ' that write, so the loop ends either way.
                 Do While (True)
                     Try
                         Do While (GlobalVars.isDatabaseLocked = True)
@@ -207,6 +208,8 @@ Partial Public Class PaperSearch
 
                         Exit Do
                     Catch ex As Exception
+                        GlobalVars.isDatabaseLocked = False
+                        Exit Do
                     End Try
 
                 Loop
@@ -269,6 +272,8 @@ Partial Public Class PaperSearch
 
                             Exit Do
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit Do
                         End Try
 
                     Loop
@@ -355,6 +360,8 @@ Partial Public Class PaperSearch
                                 GlobalVars.isDatabaseLocked = False
                                 Exit Do
                             Catch ex As Exception
+                                GlobalVars.isDatabaseLocked = False
+                                Exit Do
                             End Try
                         Loop
                     End If
@@ -495,6 +502,8 @@ Partial Public Class PaperSearch
 
                                     Exit Do
                                 Catch ex As Exception
+                                    GlobalVars.isDatabaseLocked = False
+                                    Exit Do
                                 End Try
                             Loop
 
@@ -684,7 +693,7 @@ Partial Public Class PaperSearch
             Dim JournalAndConferenceId As Integer = -1
             If prtJournal <> "-1" Or prtConference <> "-1" Then
                 ' This catch covers a SQLiteException from the name lookup. The insert loop inside
-                ' catches everything and retries.
+                ' catches everything and gives up.
                 Try
                     Using cnJournalAndConference As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                         cnJournalAndConference.Open()
@@ -731,6 +740,8 @@ Partial Public Class PaperSearch
                                 GlobalVars.isDatabaseLocked = False
                                 Exit Do
                             Catch ex As Exception
+                                GlobalVars.isDatabaseLocked = False
+                                Exit Do
                             End Try
                         Loop
                     End If
@@ -951,6 +962,8 @@ Partial Public Class PaperSearch
                     GlobalVars.isDatabaseLocked = False
                     Exit Do
                 Catch ex As Exception
+                    GlobalVars.isDatabaseLocked = False
+                    Exit Do
                 End Try
 
             Loop

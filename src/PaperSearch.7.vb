@@ -44,20 +44,20 @@ Partial Public Class PaperSearch
     End Sub
 
     Private Sub cmbCategories_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCategories.SelectedIndexChanged
-        Dim SavePathConnection As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-        SavePathConnection.Open()
-        Dim SavePathCmd As New SQLiteCommand(SavePathConnection)
-        SavePathCmd.CommandText = "SELECT * FROM tblCategories WHERE Id = @Id ORDER BY OrderInList;"
-        SavePathCmd.Parameters.AddWithValue("@Id", TryCast(cmbCategories.SelectedItem, ListItem).Value)
-        Dim drSearchPath As SQLiteDataReader
-        drSearchPath = SavePathCmd.ExecuteReader()
-        ' If several rows match, the last path wins. If none match, the text box keeps its
-        ' previous path.
-        While drSearchPath.Read
-            txtShowSaveToPath.Text = drSearchPath("Path")
-        End While
-        drSearchPath.Close()
-        SavePathConnection.Close()
+        Using SavePathConnection As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+            SavePathConnection.Open()
+            Dim SavePathCmd As New SQLiteCommand(SavePathConnection)
+            SavePathCmd.CommandText = "SELECT * FROM tblCategories WHERE Id = @Id ORDER BY OrderInList;"
+            SavePathCmd.Parameters.AddWithValue("@Id", TryCast(cmbCategories.SelectedItem, ListItem).Value)
+            Dim drSearchPath As SQLiteDataReader
+            drSearchPath = SavePathCmd.ExecuteReader()
+            ' If several rows match, the last path wins. If none match, the text box keeps its
+            ' previous path.
+            While drSearchPath.Read
+                txtShowSaveToPath.Text = drSearchPath("Path")
+            End While
+            drSearchPath.Close()
+        End Using
     End Sub
 
     Private Sub btnReturn1_Click_1(sender As Object, e As EventArgs) Handles btnRetry2.Click
@@ -71,7 +71,9 @@ Partial Public Class PaperSearch
             btnDownloadFile.Enabled = False
             imgLoadingDownload.Visible = True
             lblCaptchaMsg.Text = ""
-            bgwCheckFileSize.RunWorkerAsync()
+            ' The code goes to the worker as its argument, since the worker must not read the text
+            ' box from its own thread.
+            bgwCheckFileSize.RunWorkerAsync(txtCaptchaCode.Text)
         Else
             subStartDownload()
         End If
@@ -104,10 +106,11 @@ Partial Public Class PaperSearch
                     ChangeDefaultPathCmd.ExecuteNonQuery()
                 End Using
                 GlobalVars.isDatabaseLocked = False
-                ' Any exception retries the whole block, so this loop only ends after both updates
-                ' succeed.
+                ' An exception releases the flag and leaves the default as it was.
                 Exit Do
             Catch ex As Exception
+                GlobalVars.isDatabaseLocked = False
+                Exit Do
             End Try
         Loop
 
@@ -157,10 +160,10 @@ Partial Public Class PaperSearch
                 objHttpWebRequest.Method = "POST"
                 objHttpWebRequest.CookieContainer = cookies
 
-                If txtCaptchaCode.Text <> "" Then
+                If e.Argument <> "" Then
                     repeatRequest = True
                     Using writeStream As New StreamWriter(objHttpWebRequest.GetRequestStream())
-                        writeStream.Write("captcha_code=" & txtCaptchaCode.Text)
+                        writeStream.Write("captcha_code=" & e.Argument)
                         writeStream.Flush()
                         writeStream.Close()
                     End Using
@@ -250,7 +253,7 @@ Partial Public Class PaperSearch
         'Fix File
         Dim regexSearch As New Regex(String.Format("[{0}]", Regex.Escape(New String(Path.GetInvalidFileNameChars()))), RegexOptions.Compiled)
         prtFileName = regexSearch.Replace(prtTitle, "")
-        prtFileName = Regex.Replace(prtFileName, "/&#?[a-z0-9]{2,8};/i", "")
+        prtFileName = Regex.Replace(prtFileName, "&#?[a-z0-9]{2,8};", "", RegexOptions.IgnoreCase)
         prtFileName = prtFileName & ".pdf"
 
         'Fix filename to be under 150 characters
@@ -389,6 +392,8 @@ Partial Public Class PaperSearch
                                 GlobalVars.isDatabaseLocked = False
                                 Exit Sub
                             Catch ex As Exception
+                                GlobalVars.isDatabaseLocked = False
+                                Exit Do
                             End Try
                         Loop
 
@@ -422,8 +427,9 @@ Partial Public Class PaperSearch
         Dim percent As Int16
         ' The CLng is needed because bytes * 100 in Int32 overflows above about 21.4 million
         ' bytes. For example, 51200 of 102400 gives 50.
-        percent = CLng(bytes) * 100 / totalBytes
-        lblDownloadingPercent.Text = "Downloaded " & Math.Round(bytes / 1024) & " KB of " & Math.Round(totalBytes / 1024) & " KB ( " & prbDownloadFile.Value & "% )"
+        ' A server that sends no length gives a total of -1 or 0, and the percent then stays 0.
+        If totalBytes > 0 Then percent = CLng(bytes) * 100 / totalBytes
+        lblDownloadingPercent.Text = "Downloaded " & Math.Round(bytes / 1024) & " KB of " & Math.Round(totalBytes / 1024) & " KB ( " & percent & "% )"
         prbDownloadFile.Value = percent
     End Sub
 
@@ -464,6 +470,8 @@ Partial Public Class PaperSearch
                     Exit Do
 
                 Catch ex As Exception
+                    GlobalVars.isDatabaseLocked = False
+                    Exit Do
                 End Try
             Loop
 
@@ -491,14 +499,17 @@ Partial Public Class PaperSearch
         ElseIf strResult.IndexOf("Exception Error: ") > -1 Then
 
             strResult = strResult.Replace("Exception Error: ", "")
+            ' writeStream is the field opened by the worker, so its position is the count of bytes
+            ' already in the temp file. It is closed whatever the error. A run that failed before
+            ' opening it leaves it Nothing or closed, and the resume point as it was.
+            If writeStream IsNot Nothing AndAlso writeStream.CanSeek Then
+                prtResumeDownloadPointer = writeStream.Position
+                writeStream.Close()
+            End If
             If strResult = "The remote server returned an error: (503) Server Unavailable." Then
                 MessageBox.Show("متاسفانه سرور پاسخگو نیست" & vbCrLf & " لطفاً چند لحظه‌ی دیگر دوباره امتحان کنید", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ElseIf strResult = "The operation has timed out." Then
-                ' writeStream is the field opened by the worker, so its position is the count of
-                ' bytes already in the temp file. Paused or stopped downloads
-                ' (prtCancelDownloadFile) are not restarted here.
-                prtResumeDownloadPointer = writeStream.Position
-                writeStream.Close()
+                ' Paused or stopped downloads (prtCancelDownloadFile) are not restarted here.
                 If prtCancelDownloadFile = True Then
                     bgwDownloadFile.Dispose()
                     bgwDownloadFile.CancelAsync()
@@ -574,9 +585,9 @@ Partial Public Class PaperSearch
 
             Dim newSciHubCfduid As String
             Using objWebResponse As HttpWebResponse = objHttpWebRequest.GetResponse()
-                ' The Set-Cookie header carries both session cookies. If the header is missing,
-                ' this throws and the result becomes the error string, which is not retried.
-                newSciHubCfduid = objWebResponse.Headers("Set-Cookie").ToString
+                ' The Set-Cookie header carries both session cookies. If the header is missing, no
+                ' cookie is matched below and the session cookies stay as they were.
+                newSciHubCfduid = If(objWebResponse.Headers("Set-Cookie"), "")
                 Dim numOfBuffered As Integer
                 Dim totalBytesDownloadedForImage As Integer = 0
                 While True

@@ -475,8 +475,8 @@ Partial Public Class PaperSearch
                 End Using
                 If i1 = -1 Then
                     ' GlobalVars.isDatabaseLocked serializes writes across threads. Each wait
-                    ' sleeps 10 to 299 ms, since the upper bound of Random.Next is exclusive. The
-                    ' whole block is retried until it runs through without an exception.
+                    ' sleeps 10 to 299 ms, since the upper bound of Random.Next is exclusive. An
+                    ' exception releases the flag and drops the write.
                     While True
                         Try
                             While GlobalVars.isDatabaseLocked
@@ -501,6 +501,8 @@ Partial Public Class PaperSearch
                             GlobalVars.isDatabaseLocked = False
                             Exit While
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit While
                         End Try
                     End While
                 End If
@@ -514,7 +516,7 @@ Partial Public Class PaperSearch
                     cn.Open()
                     Dim cmd As New SQLiteCommand(cn)
 
-                    If prtJournal <> "" Or prtConference <> "" Then
+                    If prtJournal <> "-1" Or prtConference <> "-1" Then
                         ' The venue can match by either name. If several rows match, the last Id
                         ' read is used.
                         cmd.CommandText = "SELECT * FROM tblJournalsAndConferences WHERE Name = '" & prtJournal.Replace("'", "''") & "' OR Name = '" & prtConference.Replace("'", "''") & "';"
@@ -527,7 +529,8 @@ Partial Public Class PaperSearch
                         End Using
                     End If
                 End Using
-                If i2 = -1 Then
+                ' A paper with neither a journal nor a conference gets no venue row.
+                If i2 = -1 And (prtJournal <> "-1" Or prtConference <> "-1") Then
                     While True
                         Try
                             While GlobalVars.isDatabaseLocked
@@ -539,9 +542,9 @@ Partial Public Class PaperSearch
                             Using cn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                                 cn.Open()
                                 Dim cmd As New SQLiteCommand(cn)
-                                If prtJournal <> "" Then
+                                If prtJournal <> "-1" Then
                                     cmd.CommandText = "INSERT INTO tblJournalsAndConferences (Name, URL, Journal, Conference) VALUES ('" & prtJournal.Replace("'", "''") & "','',1,0);"
-                                ElseIf prtConference <> "" Then
+                                ElseIf prtConference <> "-1" Then
                                     cmd.CommandText = "INSERT INTO tblJournalsAndConferences (Name, URL, Journal, Conference) VALUES ('" & prtConference.Replace("'", "''") & "','',0,1);"
                                 End If
                                 cmd.ExecuteNonQuery()
@@ -553,6 +556,8 @@ Partial Public Class PaperSearch
                             GlobalVars.isDatabaseLocked = False
                             Exit While
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit While
                         End Try
                     End While
                 End If
@@ -610,6 +615,8 @@ Partial Public Class PaperSearch
                             GlobalVars.isDatabaseLocked = False
                             Exit While
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit While
                         End Try
                     End While
                 Else
@@ -631,14 +638,16 @@ Partial Public Class PaperSearch
 
                                 ' Every parsed field is overwritten, including "-1" sentinels, and
                                 ' InsertDate is refreshed. FileName, Category and IsSynced are
-                                ' left as they were.
-                                cmd.CommandText = "Update tblPapers SET PublisherId = " & i1 & ", URL = '" & strSearchInput.Replace("'", "''") & "', Title = '" & prtTitle.Replace("'", "''") & "', Abstract = '-1', Volume = '" & prtVolume.Replace("'", "''") & "', Issue = '" & prtIssue.Replace("'", "''") & "', FirstPage = '" & prtFirstPage.Replace("'", "''") & "', LastPage = '" & prtLastPage.Replace("'", "''") & "', JournalAndConfreneceId = '" & i2 & "', ISSN = '" & prtISSN.Replace("'", "''") & "', ISBN = '" & prtISBN.Replace("'", "''") & "', DateYear = '" & prtDateYear.Replace("'", "''") & "', DateMonth = '" & prtDateMonth.Replace("'", "''") & "', InsertDate = DATETIME('NOW', 'LOCALTIME') WHERE Id=" & prtCurrentPaperId & ";"
+                                ' left as they were. The month is stored as the insert stores it.
+                                cmd.CommandText = "Update tblPapers SET PublisherId = " & i1 & ", URL = '" & strSearchInput.Replace("'", "''") & "', Title = '" & prtTitle.Replace("'", "''") & "', Abstract = '-1', Volume = '" & prtVolume.Replace("'", "''") & "', Issue = '" & prtIssue.Replace("'", "''") & "', FirstPage = '" & prtFirstPage.Replace("'", "''") & "', LastPage = '" & prtLastPage.Replace("'", "''") & "', JournalAndConfreneceId = '" & i2 & "', ISSN = '" & prtISSN.Replace("'", "''") & "', ISBN = '" & prtISBN.Replace("'", "''") & "', DateYear = '" & prtDateYear.Replace("'", "''") & "', DateMonth = '" & New MainClass().subMonthNameToNumber(prtDateMonth) & "', InsertDate = DATETIME('NOW', 'LOCALTIME') WHERE Id=" & prtCurrentPaperId & ";"
                                 cmd.ExecuteNonQuery()
                             End Using
 
                             GlobalVars.isDatabaseLocked = False
                             Exit While
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit While
                         End Try
                     End While
                 End If
@@ -668,6 +677,8 @@ Partial Public Class PaperSearch
                         GlobalVars.isDatabaseLocked = False
                         Exit While
                     Catch ex As Exception
+                        GlobalVars.isDatabaseLocked = False
+                        Exit While
                     End Try
                 End While
                 ' Splitting on ";" undoes the " ; " join, and each part is trimmed. An author
@@ -724,6 +735,8 @@ Partial Public Class PaperSearch
                             GlobalVars.isDatabaseLocked = False
                             Exit While
                         Catch ex As Exception
+                            GlobalVars.isDatabaseLocked = False
+                            Exit While
                         End Try
                     End While
                 Next
@@ -753,6 +766,8 @@ Partial Public Class PaperSearch
                     GlobalVars.isDatabaseLocked = False
                     Exit While
                 Catch ex As Exception
+                    GlobalVars.isDatabaseLocked = False
+                    Exit While
                 End Try
             End While
         End If

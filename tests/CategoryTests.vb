@@ -14,6 +14,13 @@ Public Class CategoryTests
                        saving.Activate()
                        Assert.True(PumpUntil(Function() saving.lsbCategories.Items.Count = 2))
                        saving.txtTitle.Text = "Read later"
+                       ' Switching to another window and back keeps the edit that is not yet staged.
+                       Dim other As New Form()
+                       other.Show()
+                       Assert.True(PumpUntil(Function() Form.ActiveForm Is other))
+                       saving.Activate()
+                       Assert.True(PumpUntil(Function() Form.ActiveForm Is saving))
+                       other.Close()
                        saving.btnSaveChanges.PerformClick()
                        Assert.True(saving.IsDisposed)
 

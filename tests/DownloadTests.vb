@@ -12,8 +12,9 @@ Public Class DownloadTests
     End Sub
 
     ''' <summary>Searches as the main form does and waits for the file search to end.</summary>
-    Private Function FindFile(ByVal doi As String) As PaperSearch
+    Private Function FindFile(ByVal doi As String, Optional ByVal beforeShow As Action(Of PaperSearch) = Nothing) As PaperSearch
         Dim window As New PaperSearch(doi)
+        If beforeShow IsNot Nothing Then beforeShow(window)
         window.Show()
         Assert.True(PumpUntil(Function() (window.pnlSearchFileSuccess.Visible OrElse window.pnlSearchFileError.Visible) AndAlso Not window.bgwFetchAbstract.IsBusy AndAlso Not window.bgwConnectToMirrors.IsBusy))
         Return window
@@ -36,7 +37,10 @@ Public Class DownloadTests
         FreshTablesAndCategory()
         Dim saved As New List(Of String)
         OnUiThread(Sub()
-                       Dim first As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                       ' The category list is filled on the window's own thread.
+                       Dim filledElsewhere As Boolean = False
+                       Dim first As PaperSearch = FindFile("10.5555/cyt.2015.001", Sub(w) AddHandler w.cmbCategories.SelectedIndexChanged, Sub() filledElsewhere = filledElsewhere OrElse w.InvokeRequired)
+                       Assert.False(filledElsewhere)
                        Assert.Contains("118", first.btnDownloadFile.Text)
                        ' A category renamed through Edit Categories shows in the list once the dialog returns.
                        AnswerNextDialog(Sub(dialog)
@@ -144,7 +148,31 @@ Public Class DownloadTests
                        Assert.True(slow.btnRetry1.Visible)
                        Assert.False(slow.btnCloseWindow.Visible)
                        slow.Close()
+                       ' A server that cannot be reached, and no active server at all, end on the
+                       ' error panel with Retry.
+                       For Each change As String In {"UPDATE tblServers SET URL = 'http://library.gone.example/?doi=%%s%%';", "UPDATE tblServers SET IsActive = 0;"}
+                           Scalar(change)
+                           Dim failed As PaperSearch = FindFile("10.5555/cyt.2015.001")
+                           Assert.True(failed.pnlSearchFileError.Visible, change)
+                           Assert.True(failed.btnRetry1.Visible)
+                           failed.Close()
+                       Next
                    End Sub)
         Assert.Equal(0L, Scalar("SELECT NumOfSuccessfulFileSearches FROM tblStatistics"))
+    End Sub
+
+    <Fact>
+    Public Sub SearchAndDownloadFinishWhenTheDatabaseRefusesWrites()
+        FreshTablesAndCategory()
+        Global.Cytatro.My.MySettings.Default.CytatroLocalConnectionString &= ";Read Only=True"
+        OnUiThread(Sub()
+                       Dim window As PaperSearch = FindFile("www.journals-publisher.example/article/10.5555-cyt.2015.001")
+                       Assert.Equal("Fast Retrieval of Scientific Papers by Identifier", window.lblTitle.Text)
+                       Assert.True(window.pnlSearchFileSuccess.Visible)
+                       Dim saved As String = Download(window)
+                       Assert.True(File.Exists(saved))
+                       window.Close()
+                   End Sub)
+        Assert.False(GlobalVars.isDatabaseLocked)
     End Sub
 End Class

@@ -38,6 +38,8 @@ Public Class SearchTests
                    End Sub)
         Assert.Equal(1L, Scalar("SELECT NumOfUses FROM tblMatchStrings WHERE SupportedSiteId = 1 AND Type = 'DOI'"))
         Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblPapers WHERE DOI = '10.5555/cyt.2015.002' AND Abstract LIKE 'Files behind%'"))
+        ' A proceedings article's venue is stored as a conference, and no journal named "-1".
+        Assert.Equal("Proceedings of the Workshop on Digital Libraries:1", Scalar("SELECT group_concat(Name || ':' || Conference) FROM tblJournalsAndConferences"))
     End Sub
 
     <Fact>
@@ -73,5 +75,6 @@ Public Class SearchTests
         Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM tblAuthors"))
         Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM tblAuthorsMaps"))
         Assert.Equal(2L, Scalar("SELECT NumOfSearches FROM tblStatistics"))
+        Assert.Equal("9", Scalar("SELECT DateMonth FROM tblPapers"))
     End Sub
 End Class
