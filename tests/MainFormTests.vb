@@ -55,6 +55,15 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub MainFormOpensAndClosesWhenTheDatabaseRefusesWrites()
+        FreshDatabase()
+        EnsureStarted()
+        Global.Cytatro.My.MySettings.Default.CytatroLocalConnectionString &= ";Read Only=True"
+        OnUiThread(Sub() CloseAndWait(OpenMainForm()))
+        Assert.False(GlobalVars.isDatabaseLocked)
+    End Sub
+
+    <Fact>
     Public Sub OpenSyncShowsTheAdOrTheUpdateNotice()
         FreshDatabase()
         SetStandIn("AdImage", "http://www.articles.example/CytatroPlus/Ads/banner.png")

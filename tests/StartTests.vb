@@ -21,21 +21,6 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub MainFormOpensAndClosesWhenTheDatabaseRefusesWrites()
-        FreshDatabase()
-        EnsureStarted()
-        Global.Cytatro.My.MySettings.Default.CytatroLocalConnectionString &= ";Read Only=True"
-        OnUiThread(Sub()
-                       Dim form As New Global.Cytatro.Cytatro
-                       form.Show()
-                       Assert.True(PumpUntil(Function() Not form.bgwServerOpenSynchronization.IsBusy))
-                       form.Close()
-                       Assert.True(PumpUntil(Function() form.IsDisposed))
-                   End Sub)
-        Assert.False(GlobalVars.isDatabaseLocked)
-    End Sub
-
-    <Fact>
     Public Sub SearchWindowAndCategoryDialogsOpenAndPaint()
         FreshDatabase()
         OnUiThread(Sub()
