@@ -90,7 +90,7 @@ Public Class MainClass
         Try
             Dim StringsPerSplit As String = "|#|"
             Dim LinesPerSplit As String = vbLf
-            Dim ItemLeght As Integer = 0
+            Dim ItemLength As Integer = 0
             Dim i As Integer = 0
             Dim j As Integer = 0
             Dim strUrl As String = String.Empty
@@ -139,8 +139,8 @@ Public Class MainClass
                 SqlComm.ExecuteNonQuery()
 
                 'Update tblSupportedSites
-                Using TxtTabel1Name As New System.Net.WebClient
-                    strTblSupportedSites = TxtTabel1Name.DownloadString(strUrl & "tblSupportedSites.txt")
+                Using TableClient As New System.Net.WebClient
+                    strTblSupportedSites = TableClient.DownloadString(strUrl & "tblSupportedSites.txt")
                 End Using
 
                 ' Rows are split on line feed only. Trim below removes the carriage return left by
@@ -151,21 +151,21 @@ Public Class MainClass
                 ' The column count is taken from the first line only. A later line with more
                 ' fields than the array width raises an exception, which the Catch turns into
                 ' False.
-                For Each kvp In arrLinesSupportedSites
-                    ItemLeght = kvp.Split(StringsPerSplit).Length
+                For Each strLine In arrLinesSupportedSites
+                    ItemLength = strLine.Split(StringsPerSplit).Length
                     Exit For
                 Next
 
                 ' Cells that a short line does not reach stay Nothing. That is why the inserts
                 ' below substitute "" with If(x, "").
-                ReDim arrTblSupportedSites(arrLinesSupportedSites.Length - 1, ItemLeght - 1)
+                ReDim arrTblSupportedSites(arrLinesSupportedSites.Length - 1, ItemLength - 1)
                 j = 0
 
-                For Each kvp In arrLinesSupportedSites
+                For Each strLine In arrLinesSupportedSites
                     i = 0
 
-                    For Each keep In kvp.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
-                        arrTblSupportedSites(j, i) = keep.Trim
+                    For Each strCell In strLine.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
+                        arrTblSupportedSites(j, i) = strCell.Trim
                         i += 1
                     Next
 
@@ -188,25 +188,25 @@ Public Class MainClass
                 Next
 
                 'Insert into tblMatchStrings
-                Using TxtTabel2Name As New System.Net.WebClient
-                    strTblMatchStrings = TxtTabel2Name.DownloadString(strUrl & "tblMatchStrings.txt")
+                Using TableClient As New System.Net.WebClient
+                    strTblMatchStrings = TableClient.DownloadString(strUrl & "tblMatchStrings.txt")
                 End Using
 
                 arrLinesMatchStrings = strTblMatchStrings.TrimEnd().Split(LinesPerSplit)
 
-                For Each kvp In arrLinesMatchStrings
-                    ItemLeght = kvp.Split(StringsPerSplit).Length
+                For Each strLine In arrLinesMatchStrings
+                    ItemLength = strLine.Split(StringsPerSplit).Length
                     Exit For
                 Next
 
-                ReDim arrTblMatchStrings(arrLinesMatchStrings.Length - 1, ItemLeght - 1)
+                ReDim arrTblMatchStrings(arrLinesMatchStrings.Length - 1, ItemLength - 1)
                 j = 0
 
-                For Each kvp In arrLinesMatchStrings
+                For Each strLine In arrLinesMatchStrings
                     i = 0
 
-                    For Each keep In kvp.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
-                        arrTblMatchStrings(j, i) = keep.Trim
+                    For Each strCell In strLine.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
+                        arrTblMatchStrings(j, i) = strCell.Trim
                         i += 1
                     Next
 
@@ -231,25 +231,25 @@ Public Class MainClass
                 Next
 
                 'Insert into tblServers
-                Using TxtTabel1Name As New System.Net.WebClient
-                    strTblServers = TxtTabel1Name.DownloadString(strUrl & "tblServers.txt")
+                Using TableClient As New System.Net.WebClient
+                    strTblServers = TableClient.DownloadString(strUrl & "tblServers.txt")
                 End Using
 
                 arrLinesServers = strTblServers.TrimEnd().Split(LinesPerSplit)
 
-                For Each kvp In arrLinesServers
-                    ItemLeght = kvp.Split(StringsPerSplit).Length
+                For Each strLine In arrLinesServers
+                    ItemLength = strLine.Split(StringsPerSplit).Length
                     Exit For
                 Next
 
-                ReDim arrTblServers(arrLinesServers.Length - 1, ItemLeght - 1)
+                ReDim arrTblServers(arrLinesServers.Length - 1, ItemLength - 1)
                 j = 0
 
-                For Each kvp In arrLinesServers
+                For Each strLine In arrLinesServers
                     i = 0
 
-                    For Each keep In kvp.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
-                        arrTblServers(j, i) = keep.Trim
+                    For Each strCell In strLine.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
+                        arrTblServers(j, i) = strCell.Trim
                         i += 1
                     Next
 
@@ -273,25 +273,25 @@ Public Class MainClass
                 Next
 
                 'Insert into tblMirrors
-                Using TxtTabel1Name As New System.Net.WebClient
-                    strTblMirrors = TxtTabel1Name.DownloadString(strUrl & "tblMirrors.txt")
+                Using TableClient As New System.Net.WebClient
+                    strTblMirrors = TableClient.DownloadString(strUrl & "tblMirrors.txt")
                 End Using
 
                 arrLinesMirrors = strTblMirrors.TrimEnd().Split(LinesPerSplit)
 
-                For Each kvp In arrLinesMirrors
-                    ItemLeght = kvp.Split(StringsPerSplit).Length
+                For Each strLine In arrLinesMirrors
+                    ItemLength = strLine.Split(StringsPerSplit).Length
                     Exit For
                 Next
 
-                ReDim arrTblMirrors(arrLinesMirrors.Length - 1, ItemLeght - 1)
+                ReDim arrTblMirrors(arrLinesMirrors.Length - 1, ItemLength - 1)
                 j = 0
 
-                For Each kvp In arrLinesMirrors
+                For Each strLine In arrLinesMirrors
                     i = 0
 
-                    For Each keep In kvp.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
-                        arrTblMirrors(j, i) = keep.Trim
+                    For Each strCell In strLine.Split(New String() {StringsPerSplit}, StringSplitOptions.None)
+                        arrTblMirrors(j, i) = strCell.Trim
                         i += 1
                     Next
 
