@@ -4,7 +4,7 @@ Imports System.Data.SQLite
 
 Public Class NewCategory
     Dim pfc As New PrivateFontCollection
-    Dim pbFont As IntPtr
+    Dim fontPtr As IntPtr
 
 
     Private Sub NewCategory_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -21,17 +21,17 @@ Public Class NewCategory
     ''' pfc reads the font memory as long as it lives, so both are released when the form closes.
     ''' </summary>
     Public Sub InitMoshYekanFont()
-        Dim dim0 As Int32 = My.Resources.MoshYekan.Length
-        Dim dim1() As Byte = My.Resources.MoshYekan
-        pbFont = Marshal.AllocCoTaskMem(dim0)
-        Marshal.Copy(dim1, 0, pbFont, dim0)
-        pfc.AddMemoryFont(pbFont, dim0)
+        Dim fontLength As Int32 = My.Resources.MoshYekan.Length
+        Dim fontData() As Byte = My.Resources.MoshYekan
+        fontPtr = Marshal.AllocCoTaskMem(fontLength)
+        Marshal.Copy(fontData, 0, fontPtr, fontLength)
+        pfc.AddMemoryFont(fontPtr, fontLength)
         RefreshFontMap(pfc)
     End Sub
 
     Private Sub NewCategory_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         pfc.Dispose()
-        Marshal.FreeCoTaskMem(pbFont)
+        Marshal.FreeCoTaskMem(fontPtr)
     End Sub
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
