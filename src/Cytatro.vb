@@ -6,8 +6,8 @@ Imports System.Threading
 Imports System.Data.SQLite
 Public Class Cytatro
     Dim pfc As New PrivateFontCollection
-    Dim strIsServerSynched As Boolean
-    Dim ungerfonPtr As IntPtr
+    Dim bitIsServerSynched As Boolean
+    Dim fontPtr As IntPtr
     ''' <summary>
     ''' Copies the embedded font to unmanaged memory because AddMemoryFont takes a pointer and a
     ''' length. The loaded face is read later as pfc.Families(0). The collection reads that memory
@@ -16,16 +16,16 @@ Public Class Cytatro
     Public Sub InitMoshYekanFont()
         Dim fontdata As Byte() = My.Resources.MoshYekan
         Dim dataLen As Integer = My.Resources.MoshYekan.Length
-        ungerfonPtr = Marshal.AllocCoTaskMem(dataLen)
-        Marshal.Copy(fontdata, 0, ungerfonPtr, dataLen)
-        pfc.AddMemoryFont(ungerfonPtr, dataLen)
+        fontPtr = Marshal.AllocCoTaskMem(dataLen)
+        Marshal.Copy(fontdata, 0, fontPtr, dataLen)
+        pfc.AddMemoryFont(fontPtr, dataLen)
         RefreshFontMap(pfc)
 
     End Sub
 
     Private Sub Cytatro_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         pfc.Dispose()
-        Marshal.FreeCoTaskMem(ungerfonPtr)
+        Marshal.FreeCoTaskMem(fontPtr)
     End Sub
 
     Private Sub Home_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -82,7 +82,6 @@ Public Class Cytatro
             ' Statistics live only in row Id 1.
             mySearchCommand.CommandText = "SELECT NumOfSuccessfulDownloads FROM tblStatistics WHERE Id=1;"
             Using myStatisticsReader As SQLiteDataReader = mySearchCommand.ExecuteReader
-                Dim i As Integer = 0
                 While myStatisticsReader.Read
                     ' Highlights the donation button once there are at least two successful
                     ' downloads and the donation tab has not yet been visited.
@@ -142,9 +141,7 @@ Public Class Cytatro
         btnLunchUpdateLink.Font = New Font(pfc.Families(0), "14")
         btnLunchUpdateLink.BackColor = Color.FromArgb(223, 233, 242)
 
-        Dim myWebService As New com.cytatro.www.WebService
-
-        ' Initial default stations for the first run
+        ' Initial default categories for the first run
         Dim numOfCategories As Integer = -1
 
         Using myDatabase As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
@@ -157,12 +154,11 @@ Public Class Cytatro
         ' Zero categories is the first-run signal, and seeding happens only then.
         If (numOfCategories = 0) Then
             ' Actions which should be done on the application first run
-            Dim tempPath As String = Directory.GetParent(Application.StartupPath).ToString
             Dim catId As Integer = 1
             ' Columns are title, folder, list order and IsDefault. Unreads is the only default
             ' category.
-            Dim defaultCategoryStations(,) As String = {{"Unreads", "C:\Cytatro Downloads\Unreads", "1", 1}, {"Reads", "C:\Cytatro Downloads\Reads", "2", 0}, {"Importants", "C:\Cytatro Downloads\Importants", "3", 0}, {"Others", "C:\Cytatro Downloads\Others", "4", 0}}
-            For i As Integer = 0 To defaultCategoryStations.GetUpperBound(0)
+            Dim defaultCategories(,) As String = {{"Unreads", "C:\Cytatro Downloads\Unreads", "1", 1}, {"Reads", "C:\Cytatro Downloads\Reads", "2", 0}, {"Importants", "C:\Cytatro Downloads\Importants", "3", 0}, {"Others", "C:\Cytatro Downloads\Others", "4", 0}}
+            For i As Integer = 0 To defaultCategories.GetUpperBound(0)
                 While (True)
                     Try
                         ' Cooperative lock: while another writer holds
@@ -179,10 +175,10 @@ Public Class Cytatro
                             myDatabase.Open()
                             Dim myCategoryCommand As New SQLiteCommand(myDatabase)
                             ' Temp columns start empty or zero, and IsActive starts at 1.
-                            myCategoryCommand.CommandText = "INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (" & catId & ",'" & defaultCategoryStations(i, 0) & "'," _
-                                                        & "''" & ",'" & defaultCategoryStations(i, 1) & "'," _
-                                                         & "''" & "," & defaultCategoryStations(i, 2) & "," _
-                                                        & "0" & ",'" & defaultCategoryStations(i, 3) & "',1,1,0);"
+                            myCategoryCommand.CommandText = "INSERT INTO tblCategories (Id, Title, TitleTemp, Path, PathTemp, OrderInList, OrderInListTemp, IsDefault, IsActive, IsActiveTemp, IsTemp) VALUES (" & catId & ",'" & defaultCategories(i, 0) & "'," _
+                                                        & "''" & ",'" & defaultCategories(i, 1) & "'," _
+                                                         & "''" & "," & defaultCategories(i, 2) & "," _
+                                                        & "0" & ",'" & defaultCategories(i, 3) & "',1,1,0);"
                             myCategoryCommand.ExecuteNonQuery()
                         End Using
                         GlobalVars.isDatabaseLocked = False
@@ -195,7 +191,7 @@ Public Class Cytatro
 
                 Try
                     ' A folder that cannot be created is ignored; its row is already inserted.
-                    Dim MyDirInfo As DirectoryInfo = Directory.CreateDirectory(defaultCategoryStations(i, 1))
+                    Directory.CreateDirectory(defaultCategories(i, 1))
                 Catch ex As Exception
                 End Try
 
@@ -236,7 +232,7 @@ Public Class Cytatro
                 Me.Invoke(DirectCast(Sub() pbxAdsBanner.Load(My.Settings.AdsImageURL), Action))
                 ' Moves the beta note up by the 100-pixel banner height. Every call that finds ads
                 ' moves it another 100.
-                Me.Invoke(DirectCast(Sub() lblBetaMsg.Location = New Point(lblBetaMsg.Location.X, Convert.ToInt32(lblBetaMsg.Location.Y - 100)), Action))
+                Me.Invoke(DirectCast(Sub() lblBetaMsg.Location = New Point(lblBetaMsg.Location.X, lblBetaMsg.Location.Y - 100), Action))
             Else
                 Me.Invoke(DirectCast(Sub() pbxAdsBanner.Visible = False, Action))
                 My.Settings.AdsImageURL = String.Empty
@@ -532,7 +528,7 @@ Public Class Cytatro
         ' Get the network interfaces
         Dim strCurrentOpenedStat As String = String.Empty
         Dim strCurrentFailedSearchesStat As String = String.Empty
-        Dim strCurrentOpenedPublishers As String = String.Empty
+        Dim strCurrentOpenedPapers As String = String.Empty
         Dim strCurrentOpenedMacAddress As String = String.Empty
         Dim nics() As NetworkInterface = NetworkInterface.GetAllNetworkInterfaces
         ' Takes the first interface whose address text is non-empty; stays empty when there is
@@ -623,78 +619,78 @@ Public Class Cytatro
             mySearchCommand.CommandText = "SELECT Publishers.Name as PublisherName,JournalsAndConferences.Name As JournalsAndConferenceName,* FROM tblPapers AS Papers LEFT JOIN tblPublishers AS Publishers ON Papers.PublisherId = Publishers.Id LEFT JOIN tblJournalsAndConferences AS JournalsAndConferences ON Papers.JournalAndConfreneceId = JournalsAndConferences.Id WHERE IsSynced = 0;"
             Using myStatisticsReader As SQLiteDataReader = mySearchCommand.ExecuteReader
                 While (myStatisticsReader.Read)
-                    strCurrentOpenedPublishers += ";"
+                    strCurrentOpenedPapers += ";"
 
                     ' Each unsynced paper becomes 14 comma-separated fields in this order: URL,
                     ' publisher name, DOI, title, abstract flag, volume, issue, first page, last
                     ' page, journal or conference name, ISSN, ISBN, month, year.
-                    strCurrentOpenedPublishers += myStatisticsReader("URL").ToString.Replace(";", "%SemiCol%").Replace(",", "%Comma%") + ","
+                    strCurrentOpenedPapers += myStatisticsReader("URL").ToString.Replace(";", "%SemiCol%").Replace(",", "%Comma%") + ","
 
                     ' Append Publisher Name & PublisherURL & PublisherId
                     If (myStatisticsReader("PublisherName").ToString = "") Then
-                        strCurrentOpenedPublishers += "-1,"
+                        strCurrentOpenedPapers += "-1,"
                     Else
-                        strCurrentOpenedPublishers += myStatisticsReader("PublisherName").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
+                        strCurrentOpenedPapers += myStatisticsReader("PublisherName").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
                     End If
-                    strCurrentOpenedPublishers += myStatisticsReader("DOI").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("Title").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("DOI").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("Title").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
 
                     ' Only whether an abstract exists is sent, not its text.
                     If (myStatisticsReader("Abstract").Trim <> "") Then
-                        strCurrentOpenedPublishers += "True,"
+                        strCurrentOpenedPapers += "True,"
                     Else
-                        strCurrentOpenedPublishers += "False,"
+                        strCurrentOpenedPapers += "False,"
                     End If
 
-                    strCurrentOpenedPublishers += myStatisticsReader("Volume") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("Issue") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("FirstPage") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("LastPage") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("Volume") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("Issue") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("FirstPage") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("LastPage") & ","
 
                     ' JournalID & JournalsAndConference Name
                     If (myStatisticsReader("JournalsAndConferenceName").ToString = "") Then
-                        strCurrentOpenedPublishers += "-1,"
+                        strCurrentOpenedPapers += "-1,"
                     Else
-                        strCurrentOpenedPublishers += myStatisticsReader("JournalsAndConferenceName").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
+                        strCurrentOpenedPapers += myStatisticsReader("JournalsAndConferenceName").Replace(";", "%SemiCol%").Replace(",", "%Comma%") & ","
                     End If
-                    strCurrentOpenedPublishers += myStatisticsReader("ISSN") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("ISBN") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("DateMonth") & ","
-                    strCurrentOpenedPublishers += myStatisticsReader("DateYear").ToString
+                    strCurrentOpenedPapers += myStatisticsReader("ISSN") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("ISBN") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("DateMonth") & ","
+                    strCurrentOpenedPapers += myStatisticsReader("DateYear").ToString
                 End While
             End Using
             ' Drops the leading ';' of the first record.
-            If (strCurrentOpenedPublishers.Length > 0) Then strCurrentOpenedPublishers = strCurrentOpenedPublishers.Remove(0, 1)
+            If (strCurrentOpenedPapers.Length > 0) Then strCurrentOpenedPapers = strCurrentOpenedPapers.Remove(0, 1)
         End Using
 
-        ' These locals shadow the form field strIsServerSynched that backs prtIsServerSynched, so
+        ' These locals shadow the form field bitIsServerSynched that backs prtIsServerSynched, so
         ' assigning them never changes the closing gate.
-        Dim strIsServerSynched As Boolean = False
-        Dim strIsFailedSearchesSynched As Boolean = False
-        Dim strArePapersSynched As Boolean = False
+        Dim bitIsServerSynched As Boolean = False
+        Dim bitIsFailedSearchesSynched As Boolean = False
+        Dim bitArePapersSynched As Boolean = False
         ' Send statistics to server
-        Dim currentOpenedMacAddress As String = String.Empty
+        Dim strSyncClosedResult As String = String.Empty
         Try
             ' The reply is expected as three flags joined by ';', for statistics, failed searches
             ' and papers, e.g. "True;False;True". A failed call leaves it empty.
-            currentOpenedMacAddress = myWebService.syncClosed(strCurrentOpenedStat, strCurrentFailedSearchesStat, strCurrentOpenedPublishers, strCurrentOpenedMacAddress)
+            strSyncClosedResult = myWebService.syncClosed(strCurrentOpenedStat, strCurrentFailedSearchesStat, strCurrentOpenedPapers, strCurrentOpenedMacAddress)
         Catch ex As Exception
         End Try
 
         ' Check if the server is synched
-        Dim arrResult() As String = currentOpenedMacAddress.Split(";")
+        Dim arrResult() As String = strSyncClosedResult.Split(";")
         ' Fewer than three parts leaves all three flags False. Nothing local is then reset or
         ' deleted, and the same data is sent again at the next close.
         If (arrResult.Length >= 3) Then
             ' Each part converts from text to Boolean; "True" and "False" convert, and other text
             ' raises a conversion error.
-            strIsServerSynched = arrResult(0)
-            strIsFailedSearchesSynched = arrResult(1)
-            strArePapersSynched = arrResult(2)
+            bitIsServerSynched = arrResult(0)
+            bitIsFailedSearchesSynched = arrResult(1)
+            bitArePapersSynched = arrResult(2)
         End If
 
         ' If server is synched, reset the temp stats columns in database
-        If (strIsServerSynched = True) Then
+        If (bitIsServerSynched = True) Then
             While (True)
                 Try
                     While (GlobalVars.isDatabaseLocked)
@@ -724,7 +720,7 @@ Public Class Cytatro
         End If
 
         ' If failed searches are synched then delete the table
-        If (strIsFailedSearchesSynched = True) Then
+        If (bitIsFailedSearchesSynched = True) Then
             Using myStatsDatabase As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                 myStatsDatabase.Open()
                 Dim mySearchCommand As New SQLiteCommand(myStatsDatabase)
@@ -736,7 +732,7 @@ Public Class Cytatro
             Console.Write("Sync Failed Searches Failed !!")
         End If
 
-        If (strArePapersSynched = True) Then
+        If (bitArePapersSynched = True) Then
             While (True)
                 Try
                     While (GlobalVars.isDatabaseLocked)
@@ -853,10 +849,10 @@ Public Class Cytatro
     Public Property prtIsServerSynched As Boolean
         Get
             ' Read by FormClosing to decide whether closing must wait for the server sync.
-            Return strIsServerSynched
+            Return bitIsServerSynched
         End Get
         Set(value As Boolean)
-            strIsServerSynched = value
+            bitIsServerSynched = value
         End Set
     End Property
 
