@@ -60,7 +60,7 @@ Partial Public Class PaperSearch
         End Using
     End Sub
 
-    Private Sub btnReturn1_Click_1(sender As Object, e As EventArgs) Handles btnRetry2.Click
+    Private Sub btnRetry2_Click(sender As Object, e As EventArgs) Handles btnRetry2.Click
         subCheckInputSearch()
     End Sub
 
@@ -172,7 +172,7 @@ Partial Public Class PaperSearch
                 Dim firstFiveChars As String
                 Using objWebResponse As WebResponse = objHttpWebRequest.GetResponse()
                     Dim bytes As Byte() = New Byte(5) {}
-                    Dim n As Integer = objWebResponse.GetResponseStream().Read(bytes, 0, 5)
+                    objWebResponse.GetResponseStream().Read(bytes, 0, 5)
                     firstFiveChars = System.Text.Encoding.UTF8.GetString(bytes, 0, 5)
                 End Using
 
@@ -339,7 +339,7 @@ Partial Public Class PaperSearch
                                 ' point and starts the worker again, so a slow stream is
                                 ' downloaded as a chain of short runs.
                                 responseFile.GetResponseStream.ReadTimeout = 50
-                                numOfBuffered = responseFile.GetResponseStream().Read(readBuffer, 0, 4096)
+                                numOfBuffered = responseFile.GetResponseStream().Read(readBuffer, 0, readBuffer.Length)
                                 totalBytesDownloaded = totalBytesDownloaded + numOfBuffered
                                 bgwDownloadFile.ReportProgress(totalBytesDownloaded, totalNumOfBytesToDownload)
                                 If numOfBuffered = 0 Then
@@ -583,11 +583,11 @@ Partial Public Class PaperSearch
 
             Dim imageBuffer() As Byte = New Byte(50000) {}
 
-            Dim newSciHubCfduid As String
+            Dim strSetCookieHeader As String
             Using objWebResponse As HttpWebResponse = objHttpWebRequest.GetResponse()
                 ' The Set-Cookie header carries both session cookies. If the header is missing, no
                 ' cookie is matched below and the session cookies stay as they were.
-                newSciHubCfduid = If(objWebResponse.Headers("Set-Cookie"), "")
+                strSetCookieHeader = If(objWebResponse.Headers("Set-Cookie"), "")
                 Dim numOfBuffered As Integer
                 Dim totalBytesDownloadedForImage As Integer = 0
                 While True
@@ -606,7 +606,7 @@ Partial Public Class PaperSearch
 
             'search for cfduid for reading captcha later
             rgx = New Regex("__cfduid=(.*?);")
-            Dim matches As Match = rgx.Match(newSciHubCfduid)
+            Dim matches As Match = rgx.Match(strSetCookieHeader)
             If matches.Success Then
                 ' __cfduid is stored globally so other windows reuse it, while PHPSESSID stays
                 ' with this form's captcha.
@@ -616,13 +616,13 @@ Partial Public Class PaperSearch
 
             'search for PHPSESSID for sending the captcha code later
             rgx = New Regex("PHPSESSID=(.*?);")
-            matches = rgx.Match(newSciHubCfduid)
+            matches = rgx.Match(strSetCookieHeader)
             If matches.Success Then
                 prtSciHubPHPSESSID = matches.Groups(1).Value.ToString()
             End If
 
             Dim strmImageStream As New MemoryStream(imageBuffer)
-            imgCaptchaCodeAsBytes = Image.FromStream(strmImageStream)
+            imgCaptchaImage = Image.FromStream(strmImageStream)
             e.Result = "Success"
         Catch ex As Exception
             e.Result = "Error Loading Captcha Image: " & ex.Message
@@ -635,7 +635,7 @@ Partial Public Class PaperSearch
         If strResult = "Success" Then
             imgCaptchaLoading.Visible = False
             imgCaptchaCode.Visible = True
-            imgCaptchaCode.Image = imgCaptchaCodeAsBytes
+            imgCaptchaCode.Image = imgCaptchaImage
         ElseIf strResult.IndexOf("Error Loading Captcha Image: ") > -1 Then
             strResult = strResult.Replace("Error Loading Captcha Image: ", "")
             ' Only a timeout reloads the captcha automatically. Other errors leave the loading

@@ -224,10 +224,10 @@ Partial Class PaperSearch
 
     Public Property prtIsCaptchaNeeded() As Boolean
         Get
-            Return strIsCaptchaNeeded
+            Return bitIsCaptchaNeeded
         End Get
         Set(ByVal value As Boolean)
-            strIsCaptchaNeeded = value
+            bitIsCaptchaNeeded = value
         End Set
     End Property
 
@@ -281,7 +281,7 @@ Partial Class PaperSearch
         pnlSearchError.Visible = False
     End Sub
 
-    Private Sub lblHelpDOISearch_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblHelpSearchLink.LinkClicked
+    Private Sub lblHelpSearchLink_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblHelpSearchLink.LinkClicked
         ' Opens the help page in the default browser, built from the WebsiteURL setting.
         OpenWithDesktop(My.Settings.WebsiteURL & "/cytatroplus/help?q=searchdoi")
     End Sub

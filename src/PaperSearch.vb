@@ -124,7 +124,7 @@ Partial Public Class PaperSearch
     ''' </summary>
     Dim writeStream As System.IO.FileStream 'to write to the file
     Private strUrlToReadFileFrom As String 'web path from which file is downloaded
-    Private imgCaptchaCodeAsBytes As Image
+    Private imgCaptchaImage As Image
     Private strFileName As String 'file name as shown to user    
     Private strErrorMsg As String 'store any error message returned during download
 
@@ -150,10 +150,7 @@ Partial Public Class PaperSearch
     ''' </summary>
     Private strFetchedHtmlCode As String	'store the html code fetched from the sci hub page the loaded the search page. It has the download link, filesize and more
 
-    ''' <summary>
-    ''' Despite its prefix, this field is a Boolean and starts as False.
-    ''' </summary>
-    Private strIsCaptchaNeeded As Boolean
+    Private bitIsCaptchaNeeded As Boolean
     Private strSciHubPHPSESSID As String
     ''' <summary>
     ''' Until it is assigned, this field holds Date.MinValue, 1/1/0001 00:00:00.
