@@ -22,13 +22,13 @@ Partial Public Class PaperSearch
         ' Setting the panel#Search# label and button fonts and background
         btnRetry1.Font = New System.Drawing.Font(pfc.Families(0), "14")
         ' RGB (223, 233, 242) is the shared background of the retry, close and stop buttons.
-        btnRetry1.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Integer), Byte), CType(CType(233, Integer), Byte), CType(CType(242, Integer), Byte))
+        btnRetry1.BackColor = System.Drawing.Color.FromArgb(223, 233, 242)
         btnRetry2.Font = New System.Drawing.Font(pfc.Families(0), "14")
-        btnRetry2.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Integer), Byte), CType(CType(233, Integer), Byte), CType(CType(242, Integer), Byte))
+        btnRetry2.BackColor = System.Drawing.Color.FromArgb(223, 233, 242)
         btnCloseWindow.Font = New System.Drawing.Font(pfc.Families(0), "14")
-        btnCloseWindow.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Integer), Byte), CType(CType(233, Integer), Byte), CType(CType(242, Integer), Byte))
+        btnCloseWindow.BackColor = System.Drawing.Color.FromArgb(223, 233, 242)
         btnCloseWindow2.Font = New System.Drawing.Font(pfc.Families(0), "14")
-        btnCloseWindow2.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Integer), Byte), CType(CType(233, Integer), Byte), CType(CType(242, Integer), Byte))
+        btnCloseWindow2.BackColor = System.Drawing.Color.FromArgb(223, 233, 242)
         lblSaveToCategory.Font = New System.Drawing.Font(pfc.Families(0), "11")
         lblSearchError.Font = New System.Drawing.Font(pfc.Families(0), "14")
         btnEditCategory.Font = New System.Drawing.Font(pfc.Families(0), "9")
@@ -48,7 +48,7 @@ Partial Public Class PaperSearch
 
         ' Searching
         btnStopSearchInput.Font = New System.Drawing.Font(pfc.Families(0), "14")
-        btnStopSearchInput.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Integer), Byte), CType(CType(233, Integer), Byte), CType(CType(242, Integer), Byte))
+        btnStopSearchInput.BackColor = System.Drawing.Color.FromArgb(223, 233, 242)
         lblSearchLog.Font = New System.Drawing.Font(pfc.Families(0), "11")
         lblHelpSearchLink.Font = New System.Drawing.Font(pfc.Families(0), "14")
         lblHelpSearchLink.LinkBehavior = Windows.Forms.LinkBehavior.NeverUnderline
@@ -68,9 +68,9 @@ Partial Public Class PaperSearch
                 ' it before opening a connection and clears it after the Using block.
                 isDatabaseLocked = True ' to ensure when database is locked by a thread, other threads do not block database by accessing it
 
-                Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                    SQLiteConnection.Open()
-                    Dim command As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+                Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                    conn.Open()
+                    Dim command As SQLiteCommand = New SQLiteCommand(conn)
                     ' If tblStatistics has no row with Id 1, the update affects zero rows and no
                     ' error is raised.
                     command.CommandText = "Update tblStatistics SET NumOfSearches = NumOfSearches + 1, NumOfSearchesTemp = NumOfSearchesTemp + 1 WHERE Id = 1;"
@@ -118,9 +118,9 @@ Partial Public Class PaperSearch
 
                     isDatabaseLocked = True ' to ensure when database is locked by a thread, other threads do not block database by accessing it
 
-                    Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                        SQLiteConnection.Open()
-                        Dim command As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+                    Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                        conn.Open()
+                        Dim command As SQLiteCommand = New SQLiteCommand(conn)
                         ' Remove the items who are at the opening database time had some and they were deleted from tblCategories
                         command.CommandText = "DELETE FROM tblCategories WHERE IsTemp=1;"
                         command.ExecuteNonQuery()
@@ -141,9 +141,9 @@ Partial Public Class PaperSearch
 
             ' Cleared first so that repeated activations don't add the categories twice.
             cmbCategories.Items.Clear()
-            Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                SQLiteConnection.Open()
-                Dim commandGetSelect As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+            Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                conn.Open()
+                Dim commandGetSelect As SQLiteCommand = New SQLiteCommand(conn)
                 commandGetSelect.CommandText = "SELECT * FROM tblCategories WHERE IsActive=1 ORDER BY OrderInList;"
                 Using reader As SQLiteDataReader = commandGetSelect.ExecuteReader
                     Dim ListItemIndex As Integer = 0
@@ -319,9 +319,9 @@ Partial Public Class PaperSearch
                     bgwCheckInputSearch.ReportProgress(4)
                     e.Result = "Success sub 1"
                 ElseIf prtInputType = "Link" Then
-                    Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                        SQLiteConnection.Open()
-                        Dim command As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+                    Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                        conn.Open()
+                        Dim command As SQLiteCommand = New SQLiteCommand(conn)
                         ' Rows are ordered by NumOfUses, highest first, and the first CodeName
                         ' found anywhere in the URL wins, so when several CodeNames occur the most
                         ' used site is chosen.
@@ -411,9 +411,9 @@ Partial Public Class PaperSearch
         If prtDOI = "-1" Then
             Dim MatchStringSuccessIndex As Integer = 0
             Dim MatchStringSuccessLastFound As Integer = 0
-            Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                SQLiteConnection.Open()
-                Dim command As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+            Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                conn.Open()
+                Dim command As SQLiteCommand = New SQLiteCommand(conn)
                 command.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type = 'DOI';"
                 Using reader As SQLiteDataReader = command.ExecuteReader()
                     Do While reader.Read
@@ -452,8 +452,8 @@ Partial Public Class PaperSearch
 
                             ' The stored pattern must capture the DOI in group 1. Without a group
                             ' 1 the value is empty, so prtDOI becomes "" rather than staying "-1".
-                            Dim RegEx As New Regex(reader("Regex"))
-                            Dim rMatch As System.Text.RegularExpressions.Match = RegEx.Match(prtFetchedHtmlCode)
+                            Dim reg As New Regex(reader("Regex"))
+                            Dim rMatch As System.Text.RegularExpressions.Match = reg.Match(prtFetchedHtmlCode)
                             If rMatch.Success Then
                                 e.Result = "Success"
                                 ' Trim runs before UrlDecode, for example "10.1000%2Fabc " becomes
@@ -536,9 +536,9 @@ Partial Public Class PaperSearch
 
                     isDatabaseLocked = True ' to ensure when database is locked by a thread, other threads do not block database by accessing it
 
-                    Using SQLiteConnection = New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
-                        SQLiteConnection.Open()
-                        Dim command As SQLiteCommand = New SQLiteCommand(SQLiteConnection)
+                    Using conn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
+                        conn.Open()
+                        Dim command As SQLiteCommand = New SQLiteCommand(conn)
                         command.CommandText = "Update tblMatchStrings SET NumOfUses=NumOfUses+1 WHERE Id=" & prtMatchStringPendingUpdateId & ";"
                         command.ExecuteNonQuery()
                     End Using
