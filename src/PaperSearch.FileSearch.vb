@@ -40,47 +40,47 @@ Partial Public Class PaperSearch
 
         Else
 
-            Dim subError As String = String.Empty
+            Dim strError As String = String.Empty
 
             Select Case CStr(e.Result)
 
                 Case "Error 1" ' There are no results from Crossref satisfying the search criteria 
-                    subError = "متاسفانه مقاله‌ای با این مشخصات یافت نشد."
-                    subEnableSearchError(subError, "InvalidPublisher", True, "Retry")
+                    strError = "متاسفانه مقاله‌ای با این مشخصات یافت نشد."
+                    subEnableSearchError(strError, "InvalidPublisher", True, "Retry")
 
                 Case "Error 2" 'Maybe there are no results but it might also be that Internet or Website is slow. So try again
-                    subError = "متاسفانه اینترنت و یا سرور کند هستند !!" & Environment.NewLine & "لطفاً چند لحظه صبر کرده و دوباره تلاش کنید."
-                    subEnableSearchError(subError, "", True, "Retry")
+                    strError = "متاسفانه اینترنت و یا سرور کند هستند !!" & Environment.NewLine & "لطفاً چند لحظه صبر کرده و دوباره تلاش کنید."
+                    subEnableSearchError(strError, "", True, "Retry")
 
                 Case "Error 3" 'Bad JSON was sent back to us
-                    subError = "متاسفانه مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً دوباره امتحان کنید."
-                    subEnableSearchError(subError, "BadURL", True, "Retry")
+                    strError = "متاسفانه مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً دوباره امتحان کنید."
+                    subEnableSearchError(strError, "BadURL", True, "Retry")
 
                 Case "Error 4" 'Crossref returned bad JSON. Tell User to check their Internet connection
-                    subError = "متاسفانه مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً از وصل بودن اینترنت اطمینان حاصل نموده و دوباره امتحان کنید."
-                    subEnableSearchError(subError, "BadURL", True, "Retry")
+                    strError = "متاسفانه مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً از وصل بودن اینترنت اطمینان حاصل نموده و دوباره امتحان کنید."
+                    subEnableSearchError(strError, "BadURL", True, "Retry")
 
                 Case "Error 5" 'crossref returned empty JSON, this could be because the server is down. Tell user to try again after sometime
-                    subError = "متاسفانه اینترنت و یا سرور کند هستند !!" & Environment.NewLine & "لطفاً چند لحظه صبر کرده و دوباره تلاش کنید."
-                    subEnableSearchError(subError, "BadURL", True, "Retry")
+                    strError = "متاسفانه اینترنت و یا سرور کند هستند !!" & Environment.NewLine & "لطفاً چند لحظه صبر کرده و دوباره تلاش کنید."
+                    subEnableSearchError(strError, "BadURL", True, "Retry")
 
                 Case "Error 6" 'Error 6 comes if User Searches for files using DOI and crossref API returns "NotFound" , so again tell User to recheck the source of DOI 
                     ' Retrying the same identifier cannot help here, so this case offers
                     ' CloseWindow instead of Retry. When the input is a DOI, the message also
                     ' suggests searching by the paper's link.
                     If (prtInputType = "DOI") Then
-                        subError = "متاسفانه مقاله‌ای با این شناسه‌ی DOI یافت نشد." & Environment.NewLine
-                        subError &= "لطفاً از صحت شناسه اطمینان حاصل نموده و دوباره امتحان کنید." & Environment.NewLine
-                        subError &= "همچنین اگر لینک مقاله را دارید، می‌توانید با استفاده از لینک نیز جستجوی خود را تکرار نمایید."
+                        strError = "متاسفانه مقاله‌ای با این شناسه‌ی DOI یافت نشد." & Environment.NewLine
+                        strError &= "لطفاً از صحت شناسه اطمینان حاصل نموده و دوباره امتحان کنید." & Environment.NewLine
+                        strError &= "همچنین اگر لینک مقاله را دارید، می‌توانید با استفاده از لینک نیز جستجوی خود را تکرار نمایید."
                     Else
-                        subError = "متاسفانه مقاله‌ای با این لینک یافت نشد."
+                        strError = "متاسفانه مقاله‌ای با این لینک یافت نشد."
                     End If
 
-                    subEnableSearchError(subError, "InvalidPublisher", True, "CloseWindow")
+                    subEnableSearchError(strError, "InvalidPublisher", True, "CloseWindow")
 
                 Case "Error 7" 'sometimes due to geographical issues the URL returns server down, so tell User to try again
-                    subError = "متاسفانه در ارتباط با سرور مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً از وصل بودن اینترنت اطمینان حاصل نموده و دوباره امتحان کنید."
-                    subEnableSearchError(subError, "BadURL", True, "Retry")
+                    strError = "متاسفانه در ارتباط با سرور مشکلی پیش آمده است !!" & Environment.NewLine & "لطفاً از وصل بودن اینترنت اطمینان حاصل نموده و دوباره امتحان کنید."
+                    subEnableSearchError(strError, "BadURL", True, "Retry")
 
                 Case Else ' Everything Was Fine So Lets Now Initiate the Process of Downloading the File
                     ' The server search is started before the details are drawn, so its network
@@ -117,65 +117,65 @@ Partial Public Class PaperSearch
     ''' </summary>
     Public Sub subShowPaperDetails()
 
-        Dim subDetailsOfTheFile As String = String.Empty
+        Dim strDetailsOfTheFile As String = String.Empty
 
         If prtPublisher <> "-1" Then
-            subDetailsOfTheFile &= "Publisher: " & prtPublisher & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "Publisher: " & prtPublisher & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtJournal <> "-1" Then
-            subDetailsOfTheFile &= "Journal: " & prtJournal & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "Journal: " & prtJournal & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtConference <> "-1" Then
-            subDetailsOfTheFile &= "Conference: " & prtConference & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "Conference: " & prtConference & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtAuthor <> "-1" Then
-            subDetailsOfTheFile &= "Authors: " & prtAuthor & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "Authors: " & prtAuthor & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtVolume <> "-1" Then
-            subDetailsOfTheFile &= "Volume: " & prtVolume
+            strDetailsOfTheFile &= "Volume: " & prtVolume
             ' Issue is shown only together with Volume; an issue without a volume is dropped.
             If prtIssue <> "-1" Then
-                subDetailsOfTheFile &= " , Issue: " & prtIssue
+                strDetailsOfTheFile &= " , Issue: " & prtIssue
             End If
-            subDetailsOfTheFile &= ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtFirstPage <> "-1" Or prtLastPage <> "-1" Then
             If prtFirstPage <> "-1" And prtLastPage <> "-1" Then
-                subDetailsOfTheFile &= "Pages: " & prtFirstPage & " - " & prtLastPage & ControlChars.CrLf & ControlChars.CrLf
+                strDetailsOfTheFile &= "Pages: " & prtFirstPage & " - " & prtLastPage & ControlChars.CrLf & ControlChars.CrLf
             Else
-                subDetailsOfTheFile &= "Page: " & If(prtFirstPage <> "-1", prtFirstPage, prtLastPage) & ControlChars.CrLf & ControlChars.CrLf
+                strDetailsOfTheFile &= "Page: " & If(prtFirstPage <> "-1", prtFirstPage, prtLastPage) & ControlChars.CrLf & ControlChars.CrLf
             End If
         End If
 
         If prtDateYear <> "-1" Then
 
-            subDetailsOfTheFile &= "Date: "
+            strDetailsOfTheFile &= "Date: "
             Dim cMain As New MainClass
 
             ' A month of "0" means only the year is known, e.g. "Date: 2015".
             If prtDateMonth <> "0" Then
-                subDetailsOfTheFile += cMain.subMonthNumberToName(prtDateMonth) & " "
+                strDetailsOfTheFile += cMain.subMonthNumberToName(prtDateMonth) & " "
             End If
 
-            subDetailsOfTheFile &= prtDateYear & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= prtDateYear & ControlChars.CrLf & ControlChars.CrLf
 
         End If
 
         If prtISSN <> "-1" Then
-            subDetailsOfTheFile &= "ISSN: " & prtISSN & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "ISSN: " & prtISSN & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtISBN <> "-1" Then
-            subDetailsOfTheFile &= "ISBN: " & prtISBN & ControlChars.CrLf & ControlChars.CrLf
+            strDetailsOfTheFile &= "ISBN: " & prtISBN & ControlChars.CrLf & ControlChars.CrLf
         End If
 
         If prtDOI <> "-1" Then
-            subDetailsOfTheFile &= "DOI: " & prtDOI
+            strDetailsOfTheFile &= "DOI: " & prtDOI
         End If
 
         If prtTitle = "-1" Then
@@ -186,8 +186,8 @@ Partial Public Class PaperSearch
         txtPaperDetails.Location = New Point(45, lblTitle.Size.Height + lblTitle.Location.Y + 20)
 
         ' If every field was missing, the text box keeps whatever it showed before.
-        If subDetailsOfTheFile <> "" Then
-            txtPaperDetails.Text = subDetailsOfTheFile
+        If strDetailsOfTheFile <> "" Then
+            txtPaperDetails.Text = strDetailsOfTheFile
         End If
 
     End Sub
@@ -465,7 +465,7 @@ Partial Public Class PaperSearch
                 If reader.HasRows Then
 
                     Dim intCount As Integer
-                    Dim subStrPathIndex0 As String = String.Empty
+                    Dim strPathIndex0 As String = String.Empty
 
                     ' The list is filled on the UI thread, which owns the controls.
                     Me.Invoke(DirectCast(Sub() cmbCategories.Items.Clear(), Action))
@@ -479,7 +479,7 @@ Partial Public Class PaperSearch
                         ' The first category's path is kept as the fallback for when no row is
                         ' marked as default.
                         If intCount = 0 Then
-                            subStrPathIndex0 = reader("Path")
+                            strPathIndex0 = reader("Path")
                         End If
                         Me.Invoke(DirectCast(Sub() cmbCategories.Items.Insert(intCount, New System.Web.UI.WebControls.ListItem(reader("Title"), reader("Id"))), Action))
 
@@ -491,7 +491,7 @@ Partial Public Class PaperSearch
                         intCount += 1
 
                     End While
-                    Me.Invoke(DirectCast(Sub() subFixCmbCategories(subStrPathIndex0), Action))
+                    Me.Invoke(DirectCast(Sub() subFixCmbCategories(strPathIndex0), Action))
 
                 End If
             End Using
