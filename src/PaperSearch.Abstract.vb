@@ -158,7 +158,7 @@ Partial Public Class PaperSearch
             Using cnAbs As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                 cnAbs.Open()
                 Dim cmdAbs As New SQLiteCommand(cnAbs)
-                cmdAbs.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Abstract' ORDER BY NumOfUses DESC;"
+                cmdAbs.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Abstract' ORDER BY NumOfUses DESC;"
                 Using dr As SQLiteDataReader = cmdAbs.ExecuteReader()
                     While dr.Read()
                         If (bgwFetchAbstract.CancellationPending = True) Then
@@ -201,7 +201,7 @@ Partial Public Class PaperSearch
 
                             Dim cmdAbsUsage As New SQLiteCommand(cnAbsUsage)
 
-                            cmdAbsUsage.CommandText = "Update tblMatchStrings SET NumOfUses=NumOfUses+1 WHERE Id=" & CStr(prtMatchStringPendingUpdateId) & ";"
+                            cmdAbsUsage.CommandText = "Update tblMatchStrings SET NumOfUses=NumOfUses+1 WHERE Id=" & prtMatchStringPendingUpdateId & ";"
                             cmdAbsUsage.ExecuteNonQuery()
                         End Using
                         GlobalVars.isDatabaseLocked = False
@@ -230,7 +230,7 @@ Partial Public Class PaperSearch
                 Using cnTitle As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnTitle.Open()
                     Dim cmdTitle As New SQLiteCommand(cnTitle)
-                    cmdTitle.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Title' ORDER BY NumOfUses DESC;"
+                    cmdTitle.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Title' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdTitle.ExecuteReader()
                         While dr.Read()
                             If (bgwFetchAbstract.CancellationPending = True) Then
@@ -265,7 +265,7 @@ Partial Public Class PaperSearch
 
                                 Dim cmdTitleUsage As New SQLiteCommand(cnTitleUsage)
 
-                                cmdTitleUsage.CommandText = "Update tblMatchStrings SET NumOfUses=NumOfUses+1 WHERE Id=" & CStr(prtMatchStringPendingUpdateId) & ";"
+                                cmdTitleUsage.CommandText = "Update tblMatchStrings SET NumOfUses=NumOfUses+1 WHERE Id=" & prtMatchStringPendingUpdateId & ";"
                                 cmdTitleUsage.ExecuteNonQuery()
                             End Using
                             GlobalVars.isDatabaseLocked = False
@@ -291,7 +291,7 @@ Partial Public Class PaperSearch
                 Using cnPub As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnPub.Open()
                     Dim cmdPub As New SQLiteCommand(cnPub)
-                    cmdPub.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Publisher' ORDER BY NumOfUses DESC;"
+                    cmdPub.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Publisher' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdPub.ExecuteReader()
                         While dr.Read()
                             If (bgwFetchAbstract.CancellationPending = True) Then
@@ -379,7 +379,7 @@ Partial Public Class PaperSearch
                 Using cnAuth As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnAuth.Open()
                     Dim cmdAuth As New SQLiteCommand(cnAuth)
-                    cmdAuth.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Authors' ORDER BY NumOfUses DESC;"
+                    cmdAuth.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Authors' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdAuth.ExecuteReader()
                         While dr.Read()
                             If (bgwFetchAbstract.CancellationPending = True) Then
@@ -427,7 +427,7 @@ Partial Public Class PaperSearch
                         Dim cmdAuthUpdate As New SQLiteCommand(cnAuthUpdate)
 
                         'Start: Delete all authors in tblAuthorsMaps that has PaperId = prtCurrentPaperId
-                        cmdAuthUpdate.CommandText = "DELETE FROM tblAuthorsMaps WHERE PaperId = '" & CStr(prtCurrentPaperId) & "';"
+                        cmdAuthUpdate.CommandText = "DELETE FROM tblAuthorsMaps WHERE PaperId = '" & prtCurrentPaperId & "';"
                         ' Existing maps for this paper are removed first, so a fetch replaces the
                         ' author list instead of adding duplicate rows to it.
                         cmdAuthUpdate.ExecuteNonQuery()
@@ -493,7 +493,7 @@ Partial Public Class PaperSearch
                                         AuthorId = Convert.ToInt32(cmdAuthInsert.ExecuteScalar())
 
                                         'Start: Add New Author Map
-                                        cmdAuthInsert.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & CStr(AuthorId) & "', '" & CStr(prtCurrentPaperId) & "');"
+                                        cmdAuthInsert.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & AuthorId & "', '" & prtCurrentPaperId & "');"
                                         cmdAuthInsert.ExecuteNonQuery()
 
                                     End Using
@@ -512,7 +512,7 @@ Partial Public Class PaperSearch
                             Using cnMapInsert As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                                 cnMapInsert.Open()
                                 Dim cmdMapInsert As New SQLiteCommand(cnMapInsert)
-                                cmdMapInsert.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & CStr(AuthorId) & "', '" & CStr(prtCurrentPaperId) & "');"
+                                cmdMapInsert.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & AuthorId & "', '" & prtCurrentPaperId & "');"
                                 cmdMapInsert.ExecuteNonQuery()
                             End Using
                         End If
@@ -530,7 +530,7 @@ Partial Public Class PaperSearch
                 Using cnVol As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnVol.Open()
                     Dim cmdVol As New SQLiteCommand(cnVol)
-                    cmdVol.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Volume' ORDER BY NumOfUses DESC;"
+                    cmdVol.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Volume' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdVol.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -555,7 +555,7 @@ Partial Public Class PaperSearch
                 Using cnIssue As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnIssue.Open()
                     Dim cmdIssue As New SQLiteCommand(cnIssue)
-                    cmdIssue.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Issue' ORDER BY NumOfUses DESC;"
+                    cmdIssue.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Issue' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdIssue.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -583,7 +583,7 @@ Partial Public Class PaperSearch
                     ' independently takes its own first matching pattern.
                     cnFirstPage.Open()
                     Dim cmdFirstPage As New SQLiteCommand(cnFirstPage)
-                    cmdFirstPage.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='FirstPage' ORDER BY NumOfUses DESC;"
+                    cmdFirstPage.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='FirstPage' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdFirstPage.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -600,7 +600,7 @@ Partial Public Class PaperSearch
                 Using cnLastPage As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnLastPage.Open()
                     Dim cmdLastPage As New SQLiteCommand(cnLastPage)
-                    cmdLastPage.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='LastPage' ORDER BY NumOfUses DESC;"
+                    cmdLastPage.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='LastPage' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdLastPage.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -629,7 +629,7 @@ Partial Public Class PaperSearch
                     ' Journal and conference are each looked up here, and both can end up set.
                     cnJournal.Open()
                     Dim cmdJournal As New SQLiteCommand(cnJournal)
-                    cmdJournal.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Journal' ORDER BY NumOfUses DESC;"
+                    cmdJournal.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Journal' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdJournal.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -662,7 +662,7 @@ Partial Public Class PaperSearch
                 Using cnConf As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnConf.Open()
                     Dim cmdConf As New SQLiteCommand(cnConf)
-                    cmdConf.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='Conference' ORDER BY NumOfUses DESC;"
+                    cmdConf.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='Conference' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdConf.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -761,7 +761,7 @@ Partial Public Class PaperSearch
                 Using cnISSN As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnISSN.Open()
                     Dim cmdISSN As New SQLiteCommand(cnISSN)
-                    cmdISSN.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='ISSN' ORDER BY NumOfUses DESC;"
+                    cmdISSN.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='ISSN' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdISSN.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -785,7 +785,7 @@ Partial Public Class PaperSearch
                 Using cnISBN As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnISBN.Open()
                     Dim cmdISBN As New SQLiteCommand(cnISBN)
-                    cmdISBN.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='ISBN' ORDER BY NumOfUses DESC;"
+                    cmdISBN.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='ISBN' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdISBN.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -809,7 +809,7 @@ Partial Public Class PaperSearch
                 Using cnDateMonth As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnDateMonth.Open()
                     Dim cmdDateMonth As New SQLiteCommand(cnDateMonth)
-                    cmdDateMonth.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='DateMonth' ORDER BY NumOfUses DESC;"
+                    cmdDateMonth.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='DateMonth' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdDateMonth.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -844,7 +844,7 @@ Partial Public Class PaperSearch
                 Using cnDateYear As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cnDateYear.Open()
                     Dim cmdDateYear As New SQLiteCommand(cnDateYear)
-                    cmdDateYear.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & CStr(prtSupportedSiteId) & " AND Type='DateYear' ORDER BY NumOfUses DESC;"
+                    cmdDateYear.CommandText = "SELECT * FROM tblMatchStrings WHERE SupportedSiteId = " & prtSupportedSiteId & " AND Type='DateYear' ORDER BY NumOfUses DESC;"
                     Using dr As SQLiteDataReader = cmdDateYear.ExecuteReader()
                         While dr.Read()
                             Dim reg As New Regex(dr("Regex"))
@@ -888,7 +888,7 @@ Partial Public Class PaperSearch
             ' when MatchStringUsed is true, so a volume or issue found on its own is not saved.
             If (MatchStringUsed = True) Then
                 If (prtPublisher <> "-1") Then
-                    UpdateStr += ", PublisherId = '" & CStr(PublisherId) & "'"
+                    UpdateStr += ", PublisherId = '" & PublisherId & "'"
                 End If
 
                 If (prtVolume <> "-1") Then
@@ -907,7 +907,7 @@ Partial Public Class PaperSearch
                     UpdateStr += ", LastPage = '" & prtLastPage.Replace("'", "''") & "'"
                 End If
                 If (JournalAndConferenceId <> -1) Then
-                    UpdateStr += ", JournalAndConfreneceId = '" & CStr(JournalAndConferenceId) & "'"
+                    UpdateStr += ", JournalAndConfreneceId = '" & JournalAndConferenceId & "'"
                 End If
 
 
@@ -956,7 +956,7 @@ Partial Public Class PaperSearch
 
                         ' prtCurrentPaperId selects the row; the author maps above use the same
                         ' id.
-                        cmdUpdate.CommandText = "Update tblPapers SET " & UpdateStr & " WHERE Id=" & CStr(prtCurrentPaperId) & ";"
+                        cmdUpdate.CommandText = "Update tblPapers SET " & UpdateStr & " WHERE Id=" & prtCurrentPaperId & ";"
                         cmdUpdate.ExecuteNonQuery()
                     End Using
                     GlobalVars.isDatabaseLocked = False
