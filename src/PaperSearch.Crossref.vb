@@ -22,9 +22,6 @@ Partial Public Class PaperSearch
             Exit Sub
         End If
         Dim req As HttpWebRequest
-        Dim resp As HttpWebResponse
-        Dim hrsp As System.Net.HttpWebResponse
-        Dim strResponse As String = ""
         Dim strResponseForReplacement As String = ""
         Try
             ' prtDOI is appended to the URL as it stands, so any characters in it become part of
@@ -123,7 +120,7 @@ Partial Public Class PaperSearch
             prtIssue = "-1"
             prtFirstPage = "-1"
             prtLastPage = "-1"
-            Dim prtType As String = "-1"
+            Dim strType As String = "-1"
             prtConference = "-1"
             prtJournal = "-1"
             prtISSN = "-1"
@@ -245,7 +242,7 @@ Partial Public Class PaperSearch
                         Dim r As New Regex(dr.Item("Regex"))
                         Dim m As Match = r.Match(strPageContent)
                         If m.Success Then
-                            prtType = m.Groups(1).Value
+                            strType = m.Groups(1).Value
                         End If
                     End While
                 End Using
@@ -296,7 +293,7 @@ Partial Public Class PaperSearch
             End Using
             ' Only the Crossref type "proceedings-article" moves the venue into prtConference. All
             ' other types keep it in prtJournal.
-            If prtType = "proceedings-article" Then
+            If strType = "proceedings-article" Then
                 prtConference = prtJournal
                 prtJournal = "-1"
             End If
@@ -428,9 +425,9 @@ Partial Public Class PaperSearch
                         Dim r As New Regex(dr.Item("Regex"))
                         Dim m As Match = r.Match(strPageContent)
                         If m.Success Then
-                            Dim m2 As New MainClass()
+                            Dim cMain As New MainClass()
                             prtDateMonth = Regex.Unescape(m.Groups(1).Value)
-                            prtDateMonth = m2.subMonthNumberToName(m2.subMonthNameToNumber(prtDateMonth))
+                            prtDateMonth = cMain.subMonthNumberToName(cMain.subMonthNameToNumber(prtDateMonth))
                         End If
                     End While
                 End Using
@@ -459,7 +456,7 @@ Partial Public Class PaperSearch
 
             ' -1 stays the PublisherId when no publisher was found. The lookup is by exact name,
             ' and if several rows match, the last Id read is used.
-            Dim i1 As Integer = -1
+            Dim PublisherId As Integer = -1
             If prtPublisher <> "-1" Then
                 Using cn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
                     cn.Open()
@@ -468,12 +465,12 @@ Partial Public Class PaperSearch
                     Using dr As SQLiteDataReader = cmd.ExecuteReader()
                         If dr.HasRows Then
                             While dr.Read()
-                                i1 = dr.Item("Id")
+                                PublisherId = dr.Item("Id")
                             End While
                         End If
                     End Using
                 End Using
-                If i1 = -1 Then
+                If PublisherId = -1 Then
                     ' GlobalVars.isDatabaseLocked serializes writes across threads. Each wait
                     ' sleeps 10 to 299 ms, since the upper bound of Random.Next is exclusive. An
                     ' exception releases the flag and drops the write.
@@ -495,7 +492,7 @@ Partial Public Class PaperSearch
                                 ' last_insert_rowid() is per connection, so it has to run on the
                                 ' same open connection as the INSERT, inside this Using.
                                 cmd.CommandText = "select last_insert_rowid();"
-                                i1 = Convert.ToInt32(cmd.ExecuteScalar())
+                                PublisherId = Convert.ToInt32(cmd.ExecuteScalar())
                             End Using
 
                             GlobalVars.isDatabaseLocked = False
@@ -508,7 +505,7 @@ Partial Public Class PaperSearch
                 End If
             End If
 
-            Dim i2 As Integer = -1
+            Dim JournalAndConferenceId As Integer = -1
             ' A SQLiteException from the lookups below is swallowed. The author and statistics
             ' steps still run, and prtCurrentPaperId may then still be -1.
             Try
@@ -523,14 +520,14 @@ Partial Public Class PaperSearch
                         Using dr As SQLiteDataReader = cmd.ExecuteReader()
                             If dr.HasRows Then
                                 While dr.Read()
-                                    i2 = dr.Item("Id")
+                                    JournalAndConferenceId = dr.Item("Id")
                                 End While
                             End If
                         End Using
                     End If
                 End Using
                 ' A paper with neither a journal nor a conference gets no venue row.
-                If i2 = -1 And (prtJournal <> "-1" Or prtConference <> "-1") Then
+                If JournalAndConferenceId = -1 And (prtJournal <> "-1" Or prtConference <> "-1") Then
                     While True
                         Try
                             While GlobalVars.isDatabaseLocked
@@ -550,7 +547,7 @@ Partial Public Class PaperSearch
                                 cmd.ExecuteNonQuery()
 
                                 cmd.CommandText = "select last_insert_rowid();"
-                                i2 = Convert.ToInt32(cmd.ExecuteScalar())
+                                JournalAndConferenceId = Convert.ToInt32(cmd.ExecuteScalar())
                             End Using
 
                             GlobalVars.isDatabaseLocked = False
@@ -579,7 +576,7 @@ Partial Public Class PaperSearch
                     End Using
                 End Using
                 If prtCurrentPaperId = -1 Then
-                    Dim mcVar As New MainClass()
+                    Dim cMain As New MainClass()
                     While True
                         Try
                             While GlobalVars.isDatabaseLocked
@@ -605,7 +602,7 @@ Partial Public Class PaperSearch
                                 ' Category as empty, IsSynced as 0, and InsertDate as local time.
                                 ' The month is stored through subMonthNameToNumber.
                                 cmd.CommandText = "INSERT INTO tblPapers (URL, PublisherId, DOI, Title, Abstract, Volume, Issue, FirstPage, LastPage, JournalAndConfreneceId, ISSN, ISBN, DateYear, DateMonth, FileName, Category, InsertDate, IsSynced)" _
-                                & "VALUES ('" & strSearchInput.Replace("'", "''") & "', " & i1 & ", '" & strDOI.Replace("'", "''") & "', '" & prtTitle.Replace("'", "''") & "', '-1', '" & prtVolume.Replace("'", "''") & "', '" & prtIssue.Replace("'", "''") & "', '" & prtFirstPage.Replace("'", "''") & "', '" & prtLastPage.Replace("'", "''") & "', " & i2 & ", '" & prtISSN.Replace("'", "''") & "', '" & prtISBN.Replace("'", "''") & "', '" & prtDateYear.Replace("'", "''") & "', '" & mcVar.subMonthNameToNumber(prtDateMonth) & "','','', DATETIME('NOW', 'LOCALTIME'), 0);"
+                                & "VALUES ('" & strSearchInput.Replace("'", "''") & "', " & PublisherId & ", '" & strDOI.Replace("'", "''") & "', '" & prtTitle.Replace("'", "''") & "', '-1', '" & prtVolume.Replace("'", "''") & "', '" & prtIssue.Replace("'", "''") & "', '" & prtFirstPage.Replace("'", "''") & "', '" & prtLastPage.Replace("'", "''") & "', " & JournalAndConferenceId & ", '" & prtISSN.Replace("'", "''") & "', '" & prtISBN.Replace("'", "''") & "', '" & prtDateYear.Replace("'", "''") & "', '" & cMain.subMonthNameToNumber(prtDateMonth) & "','','', DATETIME('NOW', 'LOCALTIME'), 0);"
                                 cmd.ExecuteScalar()
 
                                 cmd.CommandText = "select last_insert_rowid();"
@@ -639,7 +636,7 @@ Partial Public Class PaperSearch
                                 ' Every parsed field is overwritten, including "-1" sentinels, and
                                 ' InsertDate is refreshed. FileName, Category and IsSynced are
                                 ' left as they were. The month is stored as the insert stores it.
-                                cmd.CommandText = "Update tblPapers SET PublisherId = " & i1 & ", URL = '" & strSearchInput.Replace("'", "''") & "', Title = '" & prtTitle.Replace("'", "''") & "', Abstract = '-1', Volume = '" & prtVolume.Replace("'", "''") & "', Issue = '" & prtIssue.Replace("'", "''") & "', FirstPage = '" & prtFirstPage.Replace("'", "''") & "', LastPage = '" & prtLastPage.Replace("'", "''") & "', JournalAndConfreneceId = '" & i2 & "', ISSN = '" & prtISSN.Replace("'", "''") & "', ISBN = '" & prtISBN.Replace("'", "''") & "', DateYear = '" & prtDateYear.Replace("'", "''") & "', DateMonth = '" & New MainClass().subMonthNameToNumber(prtDateMonth) & "', InsertDate = DATETIME('NOW', 'LOCALTIME') WHERE Id=" & prtCurrentPaperId & ";"
+                                cmd.CommandText = "Update tblPapers SET PublisherId = " & PublisherId & ", URL = '" & strSearchInput.Replace("'", "''") & "', Title = '" & prtTitle.Replace("'", "''") & "', Abstract = '-1', Volume = '" & prtVolume.Replace("'", "''") & "', Issue = '" & prtIssue.Replace("'", "''") & "', FirstPage = '" & prtFirstPage.Replace("'", "''") & "', LastPage = '" & prtLastPage.Replace("'", "''") & "', JournalAndConfreneceId = '" & JournalAndConferenceId & "', ISSN = '" & prtISSN.Replace("'", "''") & "', ISBN = '" & prtISBN.Replace("'", "''") & "', DateYear = '" & prtDateYear.Replace("'", "''") & "', DateMonth = '" & New MainClass().subMonthNameToNumber(prtDateMonth) & "', InsertDate = DATETIME('NOW', 'LOCALTIME') WHERE Id=" & prtCurrentPaperId & ";"
                                 cmd.ExecuteNonQuery()
                             End Using
 
@@ -689,7 +686,7 @@ Partial Public Class PaperSearch
                     ' An author is matched by exact name, and the last Id read wins. A new
                     ' tblAuthors row is created only when no match exists, but a mapping row is
                     ' inserted in both cases.
-                    Dim i3 As Integer = 0
+                    Dim AuthorId As Integer = 0
                     Dim exists As Boolean = False
 
                     Using cn As New SQLiteConnection(My.Settings.CytatroLocalConnectionString)
@@ -700,7 +697,7 @@ Partial Public Class PaperSearch
                             If dr.HasRows Then
                                 exists = True
                                 While dr.Read()
-                                    i3 = dr.Item("Id")
+                                    AuthorId = dr.Item("Id")
                                 End While
                             End If
                         End Using
@@ -725,10 +722,10 @@ Partial Public Class PaperSearch
                                     cmd.ExecuteScalar()
 
                                     cmd.CommandText = "select last_insert_rowid();"
-                                    i3 = Convert.ToInt32(cmd.ExecuteScalar())
+                                    AuthorId = Convert.ToInt32(cmd.ExecuteScalar())
                                 End If
 
-                                cmd.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & i3 & "', '" & prtCurrentPaperId & "');"
+                                cmd.CommandText = "INSERT INTO tblAuthorsMaps (AuthorId, PaperId) VALUES ('" & AuthorId & "', '" & prtCurrentPaperId & "');"
                                 cmd.ExecuteScalar()
                             End Using
 
