@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 
 Public Class EditCategories
     Private intCurrentCategoryIndex As Integer
-    Private bitFlagTemp As Boolean
+    Private bitIsSelectingByCode As Boolean
 
     Dim pfc As New System.Drawing.Text.PrivateFontCollection
     Dim memPointer As IntPtr
@@ -70,10 +70,10 @@ Public Class EditCategories
     End Sub
 
     Private Sub lsbCategories_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsbCategories.SelectedIndexChanged
-        ' bitFlagTemp is True only when subInitCategoriesListBox selects a row itself. That skips
-        ' staging here, because the text boxes already show that row and prtCurrentCategoryIndex
-        ' already points at it.
-        If bitFlagTemp = False Then
+        ' bitIsSelectingByCode is True only when subInitCategoriesListBox selects a row itself. That
+        ' skips staging here, because the text boxes already show that row and
+        ' prtCurrentCategoryIndex already points at it.
+        If bitIsSelectingByCode = False Then
             ' prtCurrentCategoryIndex still holds the row being left, so the text boxes are staged
             ' into that row before switching.
             Dim intCurrentCategoryId As Integer = CInt(CType(lsbCategories.Items(prtCurrentCategoryIndex), Web.UI.WebControls.ListItem).Value)
@@ -115,7 +115,7 @@ Public Class EditCategories
         End If
         ' Reset on every call so only the one selection made by subInitCategoriesListBox is
         ' skipped.
-        bitFlagTemp = False
+        bitIsSelectingByCode = False
     End Sub
 
     Private Sub btnDeleteCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteCategory.Click
@@ -185,7 +185,7 @@ Public Class EditCategories
             objConnectionOffline.Close()
 
             ' Must come before SetSelected, which raises SelectedIndexChanged.
-            bitFlagTemp = True
+            bitIsSelectingByCode = True
             lsbCategories.SetSelected(prtCurrentCategoryIndex, True)
 
             btnDeleteCategory.Text = " حذف دسته‌ی " & CType(lsbCategories.Items(prtCurrentCategoryIndex), Web.UI.WebControls.ListItem).Text
@@ -246,12 +246,12 @@ Public Class EditCategories
         End Set
     End Property
 
-    Public Property prtFlagTemp() As Boolean
+    Public Property prtIsSelectingByCode() As Boolean
         Get
-            Return bitFlagTemp
+            Return bitIsSelectingByCode
         End Get
         Set(ByVal value As Boolean)
-            bitFlagTemp = value
+            bitIsSelectingByCode = value
         End Set
     End Property
 End Class
