@@ -478,7 +478,7 @@ Partial Public Class PaperSearch
                         Try
                             While GlobalVars.isDatabaseLocked
                                 Dim r As New Random()
-                                Thread.Sleep(r.[Next](10, 300))
+                                Thread.Sleep(r.Next(10, 300))
                             End While
                             GlobalVars.isDatabaseLocked = True
 
@@ -532,7 +532,7 @@ Partial Public Class PaperSearch
                         Try
                             While GlobalVars.isDatabaseLocked
                                 Dim r As New Random()
-                                Thread.Sleep(r.[Next](10, 300))
+                                Thread.Sleep(r.Next(10, 300))
                             End While
                             GlobalVars.isDatabaseLocked = True
 
@@ -589,7 +589,7 @@ Partial Public Class PaperSearch
                                     Exit Sub
                                 End If
                                 Dim r As New Random()
-                                Thread.Sleep(r.[Next](10, 300))
+                                Thread.Sleep(r.Next(10, 300))
                             End While
                             GlobalVars.isDatabaseLocked = True
 
@@ -625,7 +625,7 @@ Partial Public Class PaperSearch
                                     Exit Sub
                                 End If
                                 Dim r As New Random()
-                                Thread.Sleep(r.[Next](10, 300))
+                                Thread.Sleep(r.Next(10, 300))
                             End While
                             GlobalVars.isDatabaseLocked = True
 
@@ -657,7 +657,7 @@ Partial Public Class PaperSearch
                     Try
                         While GlobalVars.isDatabaseLocked
                             Dim r As New Random()
-                            Thread.Sleep(r.[Next](10, 300))
+                            Thread.Sleep(r.Next(10, 300))
                         End While
                         GlobalVars.isDatabaseLocked = True
 
@@ -710,7 +710,7 @@ Partial Public Class PaperSearch
                                     Exit Sub
                                 End If
                                 Dim r As New Random()
-                                Thread.Sleep(r.[Next](10, 300))
+                                Thread.Sleep(r.Next(10, 300))
                             End While
                             GlobalVars.isDatabaseLocked = True
 
@@ -746,7 +746,7 @@ Partial Public Class PaperSearch
                 Try
                     While GlobalVars.isDatabaseLocked
                         Dim r As New Random()
-                        Thread.Sleep(r.[Next](10, 300))
+                        Thread.Sleep(r.Next(10, 300))
                     End While
                     GlobalVars.isDatabaseLocked = True
 
