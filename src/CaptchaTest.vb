@@ -135,8 +135,7 @@ Public Class CaptchaTest
                 ' Get the stream containing content returned by the server.
                 Dim buff As Byte() = New Byte(5) {}
                 ' Five bytes are enough to hold the "%PDF-" header that opens every PDF file.
-                Dim read1 As Integer = response.GetResponseStream().Read(buff, 0, 5)
-                Dim strData As String = Encoding.UTF8.GetString(buff, 0, 5)
+                response.GetResponseStream().Read(buff, 0, 5)
             End Using
 
         Catch ex As Exception
